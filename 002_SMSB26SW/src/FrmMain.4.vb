@@ -577,7 +577,7 @@ Error_Handler:
         mnuFrançais.Checked = False
         ' lng is set before Reload because Reload reads every text through it.
         lng = RsxUK
-        RS232.Lingua = Engine.language.English
+        RS232.Lingua = Engine.language.UK
         SMSlib1.Lingua = Smslib.Smslib.language.English
         Me.Disconnetti()
         Reload()
@@ -589,7 +589,7 @@ Error_Handler:
         mnuDeutsch.Checked = False
         mnuFrançais.Checked = False
         lng = RsxIT
-        RS232.Lingua = Engine.language.Italiano
+        RS232.Lingua = Engine.language.IT
         SMSlib1.Lingua = Smslib.Smslib.language.Italiano
         Reload()
         Me.Disconnetti()
@@ -601,7 +601,7 @@ Error_Handler:
         mnuDeutsch.Checked = True
         mnuFrançais.Checked = False
         lng = RsxDE
-        RS232.Lingua = Engine.language.Deutsch
+        RS232.Lingua = Engine.language.DE
         SMSlib1.Lingua = Smslib.Smslib.language.Deutsch
         Me.Disconnetti()
         Reload()
@@ -613,7 +613,7 @@ Error_Handler:
         mnuDeutsch.Checked = False
         mnuFrançais.Checked = True
         lng = RsxFR
-        RS232.Lingua = Engine.language.Français
+        RS232.Lingua = Engine.language.FR
         SMSlib1.Lingua = Smslib.Smslib.language.Français
         Me.Disconnetti()
         Reload()
@@ -657,6 +657,6 @@ Error_Handler:
         Me.TBC1.SelectedIndex = 1
         sender.Visible = True
         sender.Show()
-        ETip.ShowEditTip(sender, lng.GetString("M008"), lng.GetString("M060"), ETip.BallonTipIcons.Warning, MsgBoxStyle.Exclamation)
+        ETip.ShowEditTip(sender, lng.GetString("M008"), lng.GetString("M060"), ETip.BallonTipIcons.Exclamation, MsgBoxStyle.Exclamation)
     End Function
 End Class

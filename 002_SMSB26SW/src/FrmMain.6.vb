@@ -23,7 +23,8 @@ Partial Public Class FrmMain
 
   Private Sub mnuEsci_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEsci.Click
     mnuDisconnetti_Click(sender, e)
-    End
+    ' Closing the window writes Language.dat and ends the program.
+    Close()
   End Sub
 
 #End Region
@@ -269,7 +270,7 @@ Partial Public Class FrmMain
   Private Sub RS232_CommEvent(ByVal source As DorbeTia.MaxRS232, ByVal Mask As DorbeTia.MaxRS232.EventMasks) Handles RS232.CommEvent
 
     Select Case Mask
-      Case DorbeTia.MaxRS232.EventMasks.EvRxChar
+      Case DorbeTia.MaxRS232.EventMasks.RxChar
         ' Received characters are appended only while the terminal box is visible.
         If Tdata.Visible = True Then
           Tdata.AppendText(RS232.InputStreamString)

@@ -201,7 +201,7 @@ Partial Public Class FrmMain
 
 		' Both the receive and transmit buffers are discarded, with their flags combined by
 		' addition.
-		RS232.PurgeBuffer(DorbeTia.MaxRS232.PurgeBuffers.PURGE_RXCLEAR + DorbeTia.MaxRS232.PurgeBuffers.PURGE_TXCLEAR)
+		RS232.PurgeBuffer(DorbeTia.MaxRS232.PurgeBuffers.RXClear + DorbeTia.MaxRS232.PurgeBuffers.TxClear)
 
 		If RS232.IsOpen Then
 			RS232.Close()                           ' chiude la porta, se aperta
