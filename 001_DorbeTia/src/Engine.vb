@@ -156,7 +156,7 @@ Public Class Engine
 
     Private WithEvents TxtTerm As TextBox
     Private WithEvents Incolla As MenuItem
-    Public Buffer As New TextBox
+    Public Buffer As New LockedTextBox
     Public ImpostaCOM As New FrmCOM
 
     Private myRes As Resources.ResourceManager

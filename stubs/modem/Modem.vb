@@ -101,7 +101,7 @@ Module Modem
         Try
             Select Case name
                 Case "" : Ok()
-                Case "I" : Ok("TC35i stand-in", "REVISION 01.00")
+                Case "I" : Ok(Settings("Model"), "REVISION 01.00")
                 Case "+CPIN?" : Ok("+CPIN: " & SimState)
                 Case "^SPIC" : Ok("^SPIC: " & If(SimState = "SIM PUK", Settings("PukAttempts"), Settings("PinAttempts")))
                 Case "+CPIN=" : EnterCode(Split(arg, ","))
@@ -259,7 +259,7 @@ Module Modem
     ''' "Sent number date text" lines are its phonebook, its SMS memory and what was sent.
     ''' </summary>
     Private Sub Load()
-        Dim defaults() As String = {"Operator", "I TIM", "Network", "1", "Signal", "18", "IMEI", "351234567890123", "SMSC", "+393359609600",
+        Dim defaults() As String = {"Model", "TC35i", "Operator", "I TIM", "Network", "1", "Signal", "18", "IMEI", "351234567890123", "SMSC", "+393359609600",
             "PIN", "1234", "PUK", "12345678", "PinLock", "0", "PinAttempts", "3", "PukAttempts", "10",
             "PhonebookSize", "250", "NameLength", "16", "SmsSize", "20"}
         For i As Integer = 0 To defaults.Length - 1 Step 2
