@@ -19,6 +19,15 @@ Public Class DialogTests
         StopModem()
     End Sub
 
+    ''' <summary>An Engine in English with its port opened from Settings.ini.</summary>
+    Private Shared Function OpenEngine() As Engine
+        WriteSettings()
+        Dim modem As New Engine
+        modem.Lingua = Engine.language.UK
+        Assert.True(modem.ApriCOM())
+        Return modem
+    End Function
+
     Private Function OpenPortDialog() As FrmCOM
         Click("mnuCOM")
         Dim dialog As FrmCOM = WaitForm(Of FrmCOM)()
@@ -76,10 +85,7 @@ Public Class DialogTests
     <Fact>
     Public Sub PinDialogRetriesAWrongPinThenTakesTheRightOne()
         StartModem(Sim, Pin:=True)
-        WriteSettings()
-        Dim modem As New Engine
-        modem.Lingua = Engine.language.UK
-        Assert.True(modem.ApriCOM())
+        Dim modem As Engine = OpenEngine()
         Dim accepted As Func(Of Boolean) = EngineTests.Aside(Function() modem.PIN())
         Dim dialog As FrmPIN = WaitForm(Of FrmPIN)()
         WaitUntil(Function() OnUi(dialog, Function() Member(Of TextBox)(dialog, "tentativi").Text) = "Attempts left: 3")
@@ -101,10 +107,7 @@ Public Class DialogTests
     <Fact>
     Public Sub ABlockedSimAsksForThePukAndANewPin()
         StartModem(NewSim("PinAttempts" & vbTab & "0", "PinLock" & vbTab & "1"))
-        WriteSettings()
-        Dim modem As New Engine
-        modem.Lingua = Engine.language.UK
-        Assert.True(modem.ApriCOM())
+        Dim modem As Engine = OpenEngine()
         Dim accepted As Func(Of Boolean) = EngineTests.Aside(Function() modem.PIN())
         Dim dialog As FrmPIN = WaitForm(Of FrmPIN)()
         WaitUntil(Function() OnUi(dialog, Function() Member(Of TextBox)(dialog, "PUK").Enabled AndAlso Member(Of TextBox)(dialog, "info").Text = "SIM blocked"))
@@ -137,10 +140,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub TerminalMenusWork()
-        WriteSettings()
-        Dim modem As New Engine
-        modem.Lingua = Engine.language.UK
-        Assert.True(modem.ApriCOM())
+        Dim modem As Engine = OpenEngine()
         Dim t As FrmTerminal = ShowTerminal(modem)
         For Each key As Char In "ATI" & vbCr
             TypeKey(Screen(t), key)

@@ -95,7 +95,7 @@ Public Class EngineTests
     Public Sub CentroServiziShowsTheNumberAndSetsTheOneEntered()
         Assert.True(Modem.ApriCOM())
         Dim done As Func(Of Boolean) = Aside(Function() Modem.CentroServizi())
-        Dim box As Form = WaitForm(Function(f) f.Controls.OfType(Of TextBox).Any)
+        Dim box As Form = WaitForm(Function(f) f.Controls.OfType(Of TextBox).Any AndAlso Not TypeOf f Is SMSB26SW.FrmMain)
         Assert.Contains("+393359609600", String.Join(" ", box.Controls.OfType(Of Label).Select(Function(l) l.Text)))
         OnUi(box, Sub()
                       box.Controls.OfType(Of TextBox).First.Text = "+390987654"

@@ -7,26 +7,6 @@ Public Class MainTests
 
     Private ReadOnly W As FrmMain = Window()
 
-    Private Sub Fill(ByVal Password As String, ByVal Master As String)
-        OnUi(W, Sub()
-                    Inputs.Cancella()
-                    Control(Of TextBox)("Txpw").Text = Password
-                    If Master = "" Then
-                        Control(Of CheckBox)("CB02").Checked = True
-                    Else
-                        Control(Of CheckBox)("CB01").Checked = True
-                        Control(Of TextBox)("TxMaster").Text = Master
-                        Control(Of CheckBox)("CB03").Checked = True
-                    End If
-                    Input(Of CheckBox)("CI21S3").Checked = True
-                    Input(Of TextBox)("TI2NS31").Text = "+39333444555"
-                    Input(Of TextBox)("TI2TS31").Text = "Door open"
-                    Input(Of CheckBox)("CI60S1").Checked = True
-                    Input(Of TextBox)("TI6NS10").Text = "+39333000111"
-                    Input(Of TextBox)("TI6TS10").Text = "Power back"
-                End Sub)
-    End Sub
-
     <Fact>
     Public Sub SaveWritesAFileThatOpenReadsBack()
         Fill("2468", "+39347123456")
@@ -36,7 +16,7 @@ Public Class MainTests
         Dim lines() As String = IO.File.ReadAllLines(file)
         Assert.Equal(62, lines.Length)
         Assert.Equal("1;0;2468;1", lines(0))
-        Assert.Equal("23;1;+39333444555;Door open", lines(14))
+        Assert.Equal("21;1;+39333444555;Door open", lines(10))
 
         Fill("", "")
         Click("mnuApri")
@@ -44,8 +24,8 @@ Public Class MainTests
         WaitUntil(Function() Text("Txpw") = "2468", 10)
         Assert.Equal("+39347123456", Text("TxMaster"))
         Assert.True(OnUi(W, Function() Control(Of CheckBox)("CB01").Checked AndAlso Control(Of CheckBox)("CB03").Checked))
-        Assert.True(OnUi(W, Function() Input(Of CheckBox)("CI21S3").Checked AndAlso Input(Of CheckBox)("CI60S1").Checked))
-        Assert.Equal("Door open", OnUi(W, Function() Input(Of TextBox)("TI2TS31").Text))
+        Assert.True(OnUi(W, Function() Input(Of CheckBox)("CI21S1").Checked AndAlso Input(Of CheckBox)("CI60S1").Checked))
+        Assert.Equal("Door open", OnUi(W, Function() Input(Of TextBox)("TI2TS11").Text))
         Assert.Equal("+39333000111", OnUi(W, Function() Input(Of TextBox)("TI6NS10").Text))
     End Sub
 

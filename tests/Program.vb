@@ -18,6 +18,7 @@ Public Module Program
             _Window = Start()
             ' The program takes the runner's own command line for a .B26 file and says it cannot open it.
             AnswerMessage()
+            WaitUntil(Function() Not Member(Of Thread)(_Window, "_Disconnetti").IsAlive)
         End If
         Return _Window
     End Function
@@ -48,6 +49,27 @@ Public Module Program
     Public Function Input(Of T)(ByVal Name As String) As T
         Return Member(Of T)(Inputs, Name)
     End Function
+
+    ''' <summary>Fills the password, the master number (none when empty) and two SMS slots.</summary>
+    Public Sub Fill(ByVal Password As String, ByVal Master As String)
+        OnUi(Window, Sub()
+                         Inputs.Cancella()
+                    Control(Of TextBox)("Txpw").Text = Password
+                    If Master = "" Then
+                        Control(Of CheckBox)("CB02").Checked = True
+                    Else
+                        Control(Of CheckBox)("CB01").Checked = True
+                        Control(Of TextBox)("TxMaster").Text = Master
+                        Control(Of CheckBox)("CB03").Checked = True
+                    End If
+                    Input(Of CheckBox)("CI21S1").Checked = True
+                    Input(Of TextBox)("TI2NS11").Text = "+39333444555"
+                    Input(Of TextBox)("TI2TS11").Text = "Door open"
+                    Input(Of CheckBox)("CI60S1").Checked = True
+                    Input(Of TextBox)("TI6NS10").Text = "+39333000111"
+                    Input(Of TextBox)("TI6TS10").Text = "Power back"
+                End Sub)
+    End Sub
 
     Public Sub Click(ByVal Item As String)
         Dim w As FrmMain = If(_Window, WaitForm(Of FrmMain)())

@@ -113,15 +113,21 @@ Public Class MaxRS232
         _port.Write(Data)
     End Sub
 
+    ''' <summary>Empties the buffers that Mask names; a closed port has none.</summary>
     Public Sub PurgeBuffer(ByVal Mask As PurgeBuffers)
-        If Not IsOpen Then Exit Sub
+        Dim p As SerialPort = _port
         If (Mask And PurgeBuffers.RXClear) <> 0 Then
-            _port.DiscardInBuffer()
             SyncLock _received
                 _received.Length = 0
             End SyncLock
         End If
-        If (Mask And PurgeBuffers.TxClear) <> 0 Then _port.DiscardOutBuffer()
+        If p Is Nothing Then Exit Sub
+        Try
+            If (Mask And PurgeBuffers.RXClear) <> 0 Then p.DiscardInBuffer()
+            If (Mask And PurgeBuffers.TxClear) <> 0 Then p.DiscardOutBuffer()
+        Catch ex As InvalidOperationException
+            ' The port was closed meanwhile, and with it its buffers.
+        End Try
     End Sub
 
     Private Sub StartWatcher()

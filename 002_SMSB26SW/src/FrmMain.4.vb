@@ -56,20 +56,18 @@ Partial Public Class FrmMain
                         Case Else
                             Exit Sub
                     End Select
-
-                Case "False", 1
-                    ' Only a number of exactly four characters is considered for the PIN box.
-                    If NrOperatore.Length = 4 Then
-                        Dim ch As Char
-                        For Each ch In NrOperatore
-                            If Not Char.IsNumber(ch) Then Exit Select
-                            Me.Txpw.Text = NrOperatore
-                        Next
-
-                    End If
                 Case Else
                     Exit Select
             End Select
+            ' Only a number of exactly four characters is considered for the PIN box.
+            If NrOperatore.Length = 4 Then
+                Dim ch As Char
+                For Each ch In NrOperatore
+                    If Not Char.IsNumber(ch) Then Exit For
+                    Me.Txpw.Text = NrOperatore
+                Next
+
+            End If
         End With
 
 

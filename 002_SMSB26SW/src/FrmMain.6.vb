@@ -44,35 +44,25 @@ Partial Public Class FrmMain
 
 #Region " Menù Lingua "
 
+  ' The language changes on the window's own thread: Reload rebuilds the menu bar, which Mono's
+  ' Windows Forms cannot do from another thread.
   Private Sub mnuEnglish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEnglish.Click
-    Dim _English As Thread
-    _English = New Thread(AddressOf English)
-    _English.Name = "English"
-    _English.Start()
+    English()
     Exit Sub
   End Sub
 
   Private Sub mnuItaliano_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItaliano.Click
-    Dim _Italiano As Thread
-    _Italiano = New Thread(AddressOf Italiano)
-    _Italiano.Name = "Italiano"
-    _Italiano.Start()
+    Italiano()
     Exit Sub
   End Sub
 
   Private Sub mnuDeutsch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeutsch.Click
-    Dim _Deutsch As Thread
-    _Deutsch = New Thread(AddressOf Deutsch)
-    _Deutsch.Name = "Deutsch"
-    _Deutsch.Start()
+    Deutsch()
     Exit Sub
   End Sub
 
   Private Sub mnuFrançais_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFrançais.Click
-    Dim _Français As Thread
-    _Français = New Thread(AddressOf Français)
-    _Français.Name = "Français"
-    _Français.Start()
+    Français()
     Exit Sub
   End Sub
 

@@ -1,0 +1,42 @@
+Imports System.Globalization
+Imports System.Threading
+Imports DorbeTia
+
+''' <summary>
+''' DorbeTia in short: through Engine, on the port that Settings.ini in this program's folder names,
+''' it reads signal, operator, network and IMEI, sends an SMS, stores one, reads the stored ones back
+''' and lists the phonebook.
+''' </summary>
+Module Example
+
+    Sub Main()
+        ' LeggiSMS(...).Data reads the modem's time stamp in the Italian form dd/MM/yy hh.mm.ss.
+        Dim italian As CultureInfo = CType(New CultureInfo("it-IT").Clone, CultureInfo)
+        italian.DateTimeFormat.TimeSeparator = "."
+        Thread.CurrentThread.CurrentCulture = italian
+
+        Dim modem As New Engine
+        modem.Lingua = Engine.language.UK
+        If Not modem.ApriCOM() Then
+            Console.WriteLine("No TC35i answers on the port of Settings.ini.")
+            Environment.Exit(1)
+        End If
+        Dim bar As New ProgressBar
+        Dim panel As New StatusBarPanel
+        modem.Campo(bar, panel)
+        Console.WriteLine("Signal:    " & panel.Text)
+        Console.WriteLine("Operator:  " & modem.Operatore)
+        Console.WriteLine("Network:   " & modem.Rete)
+        Console.WriteLine("IMEI:      " & modem.IMEI)
+        Console.WriteLine("Sent:      " & modem.InviaSMS("+39340123456", "Hello from DorbeTia"))
+        Console.WriteLine("Stored:    " & modem.SalvaSMS("+39340654321", "Stored by DorbeTia"))
+        For i As Integer = 1 To modem.MemStorageSMS.SpazioOccupato
+            Dim sms As Engine.ClassSMS = modem.LeggiSMS(i)
+            Console.WriteLine("SMS " & i & ":     " & sms.Numero & " " & sms.Data.ToString("yyyy-MM-dd HH:mm", CultureInfo.InvariantCulture) & " " & sms.Testo)
+        Next
+        Console.WriteLine("Phonebook (position;number;name):")
+        Console.Write(modem.LeggiRubrica(0))
+        modem.Close()
+    End Sub
+
+End Module
