@@ -16,7 +16,7 @@ Public Class MainTests
         Dim lines() As String = IO.File.ReadAllLines(file)
         Assert.Equal(62, lines.Length)
         Assert.Equal("1;0;2468;1", lines(0))
-        Assert.Equal("21;1;+39333444555;Door open", lines(10))
+        Assert.Equal("21;1;+39333444555;Door open", lines(12))
 
         Fill("", "")
         Click("mnuApri")

@@ -41,8 +41,12 @@ Public Class ModemJobTests
                   Function() Text("SBP1") & "|" & Text("SBP2") & "|" & Text("SBP5") & "|" & File.Exists(Path.Combine(Folder, "Settings.ini")) & "|" & Member(Of Thread)(W, "_Connetti").ThreadState.ToString)
     End Sub
 
+    ''' <summary>Clicks a button of the first tab, showing the tab first as the user does.</summary>
     Private Sub Press(ByVal Button As String)
-        Later(W, Sub() Control(Of Button)(Button).PerformClick())
+        Later(W, Sub()
+                     Control(Of TabControl)("TBC1").SelectedIndex = 0
+                     Control(Of Button)(Button).PerformClick()
+                 End Sub)
     End Sub
 
     <Fact>

@@ -199,7 +199,8 @@ Public Class Engine
                     ' collapsed to a single CRLF.
                     temp.Replace(CChar(vbBack), Chr(0))
                     temp.Replace(vbCr & vbCr & vbLf, vbCr & vbLf)
-                    TxtTerm.AppendText(temp.ToString)
+                    ' This runs on the port's thread, so the terminal's own thread appends the text.
+                    TxtTerm.BeginInvoke(New Action(Of String)(AddressOf TxtTerm.AppendText), temp.ToString)
                 Else
                     Buffer.AppendText(Me.InputStreamString)
                 End If
