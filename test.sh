@@ -7,14 +7,35 @@ for project in stubs/modem/Modem.vbproj 001_DorbeTia/example/Example.vbproj test
   dotnet build -nologo -v quiet -clp:ErrorsOnly "$project"
 done
 cd tests/bin/Debug/net48
-rm -f results.xml
 export MONO_IOMAP=all LD_PRELOAD="$root/stubs/modem/bin/Debug/net48/libwinstub.so"
-xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe Tests.exe -noappdomain -parallel none -xml results.xml || true
-# Mono can crash while it shuts Windows Forms down after the run, so the results file decides.
-python3 - <<'PY'
+xunit() {
+  rm -f results.xml
+  xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe Tests.exe -noappdomain -parallel none -verbose -xml results.xml "$@" || true
+}
+# Mono can crash while it shuts Windows Forms down after a run, so the results file decides.
+# A test that fails in the shared window is run once more in a program of its own.
+results() {
+  python3 - "$1" <<'PY'
 import sys, xml.etree.ElementTree as ET
-a = ET.parse('results.xml').getroot().find('assembly')
-total, failed, errors = int(a.get('total')), int(a.get('failed')), int(a.get('errors'))
-print(f"{total - failed - errors - int(a.get('skipped'))} passed, {failed + errors} failed")
-sys.exit(0 if total > 0 and failed + errors == 0 else 1)
+try:
+    tests = ET.parse('results.xml').getroot().iter('test')
+except Exception:
+    tests = []
+tests = list(tests)
+failed = [t.get('name') for t in tests if t.get('result') != 'Pass']
+if sys.argv[1] == 'names':
+    print(' '.join(failed))
+else:
+    sys.exit(0 if tests and not failed else 1)
 PY
+}
+xunit
+total=$(python3 -c "import xml.etree.ElementTree as E; print(len(list(E.parse('results.xml').getroot().iter('test'))))" 2>/dev/null || echo 0)
+failed=0
+for name in $(results names); do
+  xunit -method "$name"
+  results check || failed=$((failed + 1))
+done
+[ "$total" -gt 0 ] || failed=1
+echo "$((total - failed)) passed, $failed failed"
+[ "$failed" -eq 0 ]

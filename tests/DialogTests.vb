@@ -29,6 +29,8 @@ Public Class DialogTests
     End Function
 
     Private Function OpenPortDialog() As FrmCOM
+        WaitUntil(Function() OnUi(W, Function() Control(Of MenuItem)("mnuCOM").Enabled) AndAlso Not Control(Of Engine)("RS232").IsOpen, 30,
+                  Function() "mnuCOM enabled " & OnUi(W, Function() Control(Of MenuItem)("mnuCOM").Enabled) & ", port open " & Control(Of Engine)("RS232").IsOpen)
         Click("mnuCOM")
         Dim dialog As FrmCOM = WaitForm(Of FrmCOM)()
         WaitUntil(Function() OnUi(dialog, Function() Member(Of ComboBox)(dialog, "CBcom").Items.Contains("COM3") AndAlso Member(Of ComboBox)(dialog, "CBbaudrate").SelectedItem IsNot Nothing))
