@@ -44,25 +44,35 @@ Partial Public Class FrmMain
 
 #Region " Menù Lingua "
 
-  ' The language changes on the window's own thread: Reload rebuilds the menu bar, which Mono's
-  ' Windows Forms cannot do from another thread.
   Private Sub mnuEnglish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEnglish.Click
-    English()
+    Dim _English As Thread
+    _English = New Thread(AddressOf English)
+    _English.Name = "English"
+    _English.Start()
     Exit Sub
   End Sub
 
   Private Sub mnuItaliano_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItaliano.Click
-    Italiano()
+    Dim _Italiano As Thread
+    _Italiano = New Thread(AddressOf Italiano)
+    _Italiano.Name = "Italiano"
+    _Italiano.Start()
     Exit Sub
   End Sub
 
   Private Sub mnuDeutsch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeutsch.Click
-    Deutsch()
+    Dim _Deutsch As Thread
+    _Deutsch = New Thread(AddressOf Deutsch)
+    _Deutsch.Name = "Deutsch"
+    _Deutsch.Start()
     Exit Sub
   End Sub
 
   Private Sub mnuFrançais_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFrançais.Click
-    Français()
+    Dim _Français As Thread
+    _Français = New Thread(AddressOf Français)
+    _Français.Name = "Français"
+    _Français.Start()
     Exit Sub
   End Sub
 
