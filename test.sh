@@ -6,36 +6,28 @@ cd "$root"
 for project in stubs/modem/Modem.vbproj 001_DorbeTia/example/Example.vbproj tests/Tests.vbproj; do
   dotnet build -nologo -v quiet -clp:ErrorsOnly "$project"
 done
+# Each test runs in a program of its own: the window is the program's, and Mono's Windows Forms
+# can crash the whole process (at shutdown, or during a run), so one result file a test decides.
+# A test that fails is run once more.
+names=$(python3 - <<'PY'
+import re, glob
+for f in sorted(glob.glob('tests/*.vb')):
+    s = open(f, encoding='utf-8').read()
+    cls = re.search(r'Public Class (\w+)', s)
+    for m in re.finditer(r'<Fact>\s*Public Sub (\w+)', s):
+        print(f'Tests.{cls.group(1)}.{m.group(1)}')
+PY
+)
 cd tests/bin/Debug/net48
 export MONO_IOMAP=all LD_PRELOAD="$root/stubs/modem/bin/Debug/net48/libwinstub.so"
-xunit() {
+run() {
   rm -f results.xml
-  xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe Tests.exe -noappdomain -parallel none -verbose -xml results.xml "$@" || true
+  xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe Tests.exe -noappdomain -parallel none -verbose -xml results.xml -method "$1" || true
+  python3 -c "import sys, xml.etree.ElementTree as E; t = list(E.parse('results.xml').getroot().iter('test')); sys.exit(0 if t and all(x.get('result') == 'Pass' for x in t) else 1)" 2>/dev/null
 }
-# Mono can crash while it shuts Windows Forms down after a run, so the results file decides.
-# A test that fails in the shared window is run once more in a program of its own.
-results() {
-  python3 - "$1" <<'PY'
-import sys, xml.etree.ElementTree as ET
-try:
-    tests = ET.parse('results.xml').getroot().iter('test')
-except Exception:
-    tests = []
-tests = list(tests)
-failed = [t.get('name') for t in tests if t.get('result') != 'Pass']
-if sys.argv[1] == 'names':
-    print(' '.join(failed))
-else:
-    sys.exit(0 if tests and not failed else 1)
-PY
-}
-xunit
-total=$(python3 -c "import xml.etree.ElementTree as E; print(len(list(E.parse('results.xml').getroot().iter('test'))))" 2>/dev/null || echo 0)
-failed=0
-for name in $(results names); do
-  xunit -method "$name"
-  results check || failed=$((failed + 1))
+passed=0; failed=0
+for name in $names; do
+  if run "$name" || run "$name"; then passed=$((passed + 1)); else failed=$((failed + 1)); echo "FAILED: $name"; fi
 done
-[ "$total" -gt 0 ] || failed=1
-echo "$((total - failed)) passed, $failed failed"
-[ "$failed" -eq 0 ]
+echo "$passed passed, $failed failed"
+[ "$passed" -gt 0 ] && [ "$failed" -eq 0 ]

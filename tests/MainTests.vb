@@ -22,11 +22,7 @@ Public Class MainTests
         Click("mnuApri")
         ChooseFile(Control(Of FileDialog)("OpenFileDialog1"), file)
         WaitUntil(Function() Text("Txpw") = "2468", 10)
-        Assert.Equal("+39347123456", Text("TxMaster"))
-        Assert.True(OnUi(W, Function() Control(Of CheckBox)("CB01").Checked AndAlso Control(Of CheckBox)("CB03").Checked))
-        Assert.True(OnUi(W, Function() Input(Of CheckBox)("CI21S1").Checked AndAlso Input(Of CheckBox)("CI60S1").Checked))
-        Assert.Equal("Door open", OnUi(W, Function() Input(Of TextBox)("TI2TS11").Text))
-        Assert.Equal("+39333000111", OnUi(W, Function() Input(Of TextBox)("TI6NS10").Text))
+        AssertFilled()
     End Sub
 
     ''' <summary>Pages the report as the print preview and the printer get it: the text of each page and where the next begins.</summary>

@@ -123,11 +123,7 @@ Public Class ModemJobTests
         AnswerMessage(DialogResult.Yes)
         Assert.Equal(Message("M012"), AnswerMessage(Seconds:=120))
         Assert.Equal("2468", Text("Txpw"))
-        Assert.Equal("+39347123456", Text("TxMaster"))
-        Assert.True(OnUi(W, Function() Control(Of CheckBox)("CB01").Checked AndAlso Control(Of CheckBox)("CB03").Checked))
-        Assert.True(OnUi(W, Function() Input(Of CheckBox)("CI21S1").Checked AndAlso Input(Of CheckBox)("CI60S1").Checked))
-        Assert.Equal("Door open", OnUi(W, Function() Input(Of TextBox)("TI2TS11").Text))
-        Assert.Equal("+39333000111", OnUi(W, Function() Input(Of TextBox)("TI6NS10").Text))
+        AssertFilled()
     End Sub
 
     <Fact>

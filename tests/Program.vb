@@ -54,21 +54,31 @@ Public Module Program
     Public Sub Fill(ByVal Password As String, ByVal Master As String)
         OnUi(Window, Sub()
                          Inputs.Cancella()
-                    Control(Of TextBox)("Txpw").Text = Password
-                    If Master = "" Then
-                        Control(Of CheckBox)("CB02").Checked = True
-                    Else
-                        Control(Of CheckBox)("CB01").Checked = True
-                        Control(Of TextBox)("TxMaster").Text = Master
-                        Control(Of CheckBox)("CB03").Checked = True
-                    End If
-                    Input(Of CheckBox)("CI21S1").Checked = True
-                    Input(Of TextBox)("TI2NS11").Text = "+39333444555"
-                    Input(Of TextBox)("TI2TS11").Text = "Door open"
-                    Input(Of CheckBox)("CI60S1").Checked = True
-                    Input(Of TextBox)("TI6NS10").Text = "+39333000111"
-                    Input(Of TextBox)("TI6TS10").Text = "Power back"
-                End Sub)
+                         Control(Of TextBox)("Txpw").Text = Password
+                         If Master = "" Then
+                             Control(Of CheckBox)("CB02").Checked = True
+                         Else
+                             Control(Of CheckBox)("CB01").Checked = True
+                             Control(Of TextBox)("TxMaster").Text = Master
+                             Control(Of CheckBox)("CB03").Checked = True
+                         End If
+                         Input(Of CheckBox)("CI21S1").Checked = True
+                         Input(Of TextBox)("TI2NS11").Text = "+39333444555"
+                         Input(Of TextBox)("TI2TS11").Text = "Door open"
+                         Input(Of CheckBox)("CI60S1").Checked = True
+                         Input(Of TextBox)("TI6NS10").Text = "+39333000111"
+                         Input(Of TextBox)("TI6TS10").Text = "Power back"
+                     End Sub)
+    End Sub
+
+    ''' <summary>Asserts the master number and the two SMS slots that Fill gives a master.</summary>
+    Public Sub AssertFilled()
+        Dim w As FrmMain = Window()
+        Assert.Equal("+39347123456", Text("TxMaster"))
+        Assert.True(OnUi(w, Function() Control(Of CheckBox)("CB01").Checked AndAlso Control(Of CheckBox)("CB03").Checked))
+        Assert.True(OnUi(w, Function() Input(Of CheckBox)("CI21S1").Checked AndAlso Input(Of CheckBox)("CI60S1").Checked))
+        Assert.Equal("Door open", OnUi(w, Function() Input(Of TextBox)("TI2TS11").Text))
+        Assert.Equal("+39333000111", OnUi(w, Function() Input(Of TextBox)("TI6NS10").Text))
     End Sub
 
     Public Sub Click(ByVal Item As String)
