@@ -134,10 +134,11 @@ Public Class DialogTests
         Return WaitForm(Of FrmTerminal)()
     End Function
 
-    ''' <summary>Clicks Item and ends the common dialog it shows with OK.</summary>
+    ''' <summary>Clicks Item and ends the common dialog it shows with OK, by its OK button where it names one.</summary>
     Private Sub ClickAndAccept(ByVal Terminal As FrmTerminal, ByVal Item As MenuItem, ByVal Title As String)
         Later(Terminal, Sub() Item.PerformClick())
-        Close(WaitForm(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Text.Contains(Title)), DialogResult.OK)
+        Dim dialog As Form = WaitForm(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Text.Contains(Title))
+        If dialog.AcceptButton Is Nothing Then Close(dialog, DialogResult.OK) Else OnUi(dialog, Sub() dialog.AcceptButton.PerformClick())
     End Sub
 
     <Fact>
@@ -175,13 +176,17 @@ Public Class DialogTests
         Dim count As PrintPageEventHandler = Sub(s, e) pages += 1
         AddHandler Member(Of PrintDocument)(t, "PrintDocument1").PrintPage, count
         OnUi(t, Sub() Screen(t).Text = String.Join(vbCrLf, Enumerable.Repeat("AT+CSQ", 120)))
+        Dim before() As String = Printed()
         ClickAndAccept(t, Member(Of MenuItem)(t, "mnuStampa"), "Print")
         WaitUntil(Function() pages >= 2, 20)
+        Assert.Contains("AT+CSQ", PrintedText(before))
         pages = 0
         Later(t, Sub() Member(Of MenuItem)(t, "mnuAnteprima").PerformClick())
         Dim preview As Form = WaitForm(Function(f) TypeOf f Is PrintPreviewDialog)
         WaitUntil(Function() pages >= 2, 20)
         Close(preview)
+        Thread.Sleep(5000)
+        Assert.Equal(1, Printed().Except(before).Count)
 
         OnUi(t, Sub() Screen(t).Clear())
         For Each key As Char In "AT+CMGW=+39340" & vbCr

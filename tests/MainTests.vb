@@ -37,7 +37,9 @@ Public Class MainTests
             Dim dialog As Form = Confirm()
             WaitUntil(Function() starts.Count > 0, 30)
             Thread.Sleep(1000)
-            If dialog IsNot Nothing Then Close(dialog)
+            ' The preview is closed as its Close button does, so that the next one lays the pages out anew.
+            If dialog IsNot Nothing Then OnUi(dialog, Sub() dialog.Close())
+            If dialog IsNot Nothing Then WaitUntil(Function() Not dialog.Visible, 20)
         Finally
             RemoveHandler document.PrintPage, count
         End Try
@@ -52,17 +54,27 @@ Public Class MainTests
                         If TypeOf c Is CheckBox Then CType(c, CheckBox).Checked = True Else c.Text = "+3933300011" & c.Name.Length
                     Next
                 End Sub)
+        Dim before() As String = Printed()
         Dim pages As List(Of Integer) = Report("mnuAnteprima", Function() WaitForm(Function(f) TypeOf f Is PrintPreviewDialog))
         Assert.True(pages.Count >= 2, "the full report takes more than one page")
         Dim box As RichTextBoxEx = Control(Of RichTextBoxEx)("TxPRINT")
         Assert.Equal(0, OnUi(W, Function() box.TextLength))
 
+        ' Printed after a preview, the report goes to the printer with every line.
         pages = Report("mnuStampa", Function()
                                          Dim dialog As Form = WaitForm(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Text = "Print")
-                                         Close(dialog, DialogResult.OK)
+                                         OnUi(dialog, Sub() dialog.AcceptButton.PerformClick())
                                          Return Nothing
                                      End Function)
         Assert.True(pages.Count >= 2)
+        Dim text As String = PrintedText(before)
+        Assert.Contains("+39347123456", text)
+        Assert.Equal(60, Split(text, "SMS n°").Length - 1)
+
+        ' A preview after printing shows the pages again and sends nothing to the printer.
+        Assert.True(Report("mnuAnteprima", Function() WaitForm(Function(f) TypeOf f Is PrintPreviewDialog)).Count >= 2)
+        Thread.Sleep(5000)
+        Assert.Equal(1, Printed().Except(before).Count)
     End Sub
 
     <Fact>
@@ -80,7 +92,9 @@ Public Class MainTests
                                                   box.Clear()
                                                   Return New Integer() {first, last}
                                               End Function)
-            Dim perPage As Integer = CInt(Math.Floor(200 / New Font("Courier New", 10).GetHeight(g)))
+            ' The margins, in 1/100 inch, are laid out in points.
+            g.PageUnit = GraphicsUnit.Point
+            Dim perPage As Integer = CInt(Math.Floor(200 * 0.72 / New Font("Courier New", 10).GetHeight(g)))
             Assert.Equal(String.Join(vbLf, Enumerable.Range(1, perPage).Select(Function(i) "line " & i)).Length + 1, result(0))
             Assert.True(result(1) > result(0))
         End Using

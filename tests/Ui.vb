@@ -158,6 +158,29 @@ Public Module Ui
         Return e.Handled
     End Function
 
+    ''' <summary>The PDF files that the CUPS PDF printer has written (cups-pdf puts them in ~/PDF).</summary>
+    Public Function Printed() As String()
+        Dim output As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Return If(Directory.Exists(output), Directory.GetFiles(output, "*.pdf"), New String() {})
+    End Function
+
+    ''' <summary>Waits for a PDF from the printer that is not in Before and returns its text.</summary>
+    Public Function PrintedText(ByVal Before() As String) As String
+        Dim text As String = Nothing
+        WaitUntil(Function()
+                      Dim file As String = Printed().Except(Before).FirstOrDefault
+                      If file Is Nothing Then Return False
+                      Dim info As New ProcessStartInfo("pdftotext", "-layout """ & file & """ -")
+                      info.UseShellExecute = False
+                      info.RedirectStandardOutput = True
+                      Dim p As Process = Process.Start(info)
+                      text = p.StandardOutput.ReadToEnd
+                      p.WaitForExit()
+                      Return p.ExitCode = 0
+                  End Function, 60)
+        Return text
+    End Function
+
     ''' <summary>Chooses File in a file dialog of the program that is showing.</summary>
     Public Sub ChooseFile(ByVal Dialog As FileDialog, ByVal File As String)
         Dim form As Form = WaitForm(Function(f) f.Controls.Contains(Member(Of Button)(Dialog, "openSaveButton")))

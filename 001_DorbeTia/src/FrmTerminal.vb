@@ -139,6 +139,7 @@ Public Class FrmTerminal
         ' Initialize the PrintDialog and print the file.
         Dim printDlg As New PrintDialog
         printDlg.Document = PrintDocument1
+        PrintDocument1.PrintController = New StandardPrintController
 
         If printDlg.ShowDialog() = DialogResult.OK Then PrintDocument1.Print()
 
@@ -152,6 +153,7 @@ Public Class FrmTerminal
         ' as a message instead of ending the program.
         Try
             previewDlg.Document = PrintDocument1
+            PrintDocument1.PrintController = New StandardPrintController
             previewDlg.ShowDialog()
         Catch ex As Exception
             MessageBox.Show("An error occurred while trying to load the document for Print Preview. Make sure you currently have access to a printer. A printer must be connected and accessible for Print Preview to work.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -209,14 +211,17 @@ Public Class FrmTerminal
         'pagina
         linesPerPage = CInt(h / f.Height)
         'Definisce l'area su cui imprimere il testo
-        area = New RectangleF(x, y, w, h)
+        ' The area is in points, which every Graphics places alike: Mono's printer takes the default
+        ' unit, 1/100 inch like the sizes above, for a point and would print past the paper's edge.
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        area = New RectangleF(x * 0.72F, y * 0.72F, w * 0.72F, h * 0.72F)
         'Imposta il formato in base all'area da stampare
         Dim format As New StringFormat(StringFormatFlags.LineLimit)
 
         ' _printLength is used to store the last character printed.
         ' Determina l'ultimo carattere stampato e determina il totale dei
         'caratteri che possono essere contenuti all'interno della pagina
-        e.Graphics.MeasureString(Mid(Terminal.Text, _printLength + 1), f, New SizeF(w, h), format, charsOnPage, linesFilled)
+        e.Graphics.MeasureString(Mid(Terminal.Text, _printLength + 1), f, area.Size, format, charsOnPage, linesFilled)
 
         ' Draws the string within the bounds of the page.
         'Stampa il testo

@@ -120,6 +120,7 @@ Partial Public Class FrmMain
       Me.PrintPreviewDialog1.Document = Me.PrintDocument1
       Me.PrintPreviewDialog1.StartPosition = FormStartPosition.CenterScreen
       Me.PrintPreviewDialog1.Size = New Size(640, 480)
+      Me.PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
       Me.PrintPreviewDialog1.ShowDialog()
     Catch Myex
       MessageBox.Show("An error occurred while trying to load the document for Print Preview. Make sure you currently have access to a printer. A printer must be connected and accessible for Print Preview to work.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -135,6 +136,7 @@ Partial Public Class FrmMain
 
     Dim PrintDialog1 As New PrintDialog
     PrintDialog1.Document = Me.PrintDocument1
+    PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
 
     If PrintDialog1.ShowDialog = DialogResult.OK Then
       PrintDocument1.Print()

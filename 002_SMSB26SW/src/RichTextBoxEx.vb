@@ -10,10 +10,13 @@ Public Class RichTextBoxEx
     ''' <summary>
     ''' Draws the text from charFrom to charTo line by line, each line in its own font, inside the
     ''' page's margins (measureOnly draws nothing), and returns the first character that did not
-    ''' fit.
+    ''' fit. The page is laid out in points, which every Graphics places alike (Mono's printer takes
+    ''' its default unit, 1/100 inch, for a point and would print past the paper's edge).
     ''' </summary>
     Public Function FormatRange(ByVal measureOnly As Boolean, ByVal e As PrintPageEventArgs, ByVal charFrom As Integer, ByVal charTo As Integer) As Integer
-        Dim area As Rectangle = e.MarginBounds
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        Dim margins As Rectangle = e.MarginBounds
+        Dim area As New RectangleF(margins.X * 0.72F, margins.Y * 0.72F, margins.Width * 0.72F, margins.Height * 0.72F)
         Dim all As String = Text
         Dim y As Single = area.Top
         Do While charFrom < charTo
@@ -24,7 +27,7 @@ Public Class RichTextBoxEx
             Dim height As Single = lineFont.GetHeight(e.Graphics)
             If y + height > area.Bottom AndAlso y > area.Top Then Exit Do
             If Not measureOnly Then
-                e.Graphics.DrawString(all.Substring(charFrom, lineEnd - charFrom), lineFont, Brushes.Black, New RectangleF(area.Left, y, area.Width, height))
+                e.Graphics.DrawString(all.Substring(charFrom, lineEnd - charFrom), lineFont, Brushes.Black, area.Left, y)
             End If
             y += height
             charFrom = lineEnd + 1
