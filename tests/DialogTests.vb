@@ -91,11 +91,15 @@ Public Class DialogTests
         Dim accepted As Func(Of Boolean) = EngineTests.Aside(Function() modem.PIN())
         Dim dialog As FrmPIN = WaitForm(Of FrmPIN)()
         WaitUntil(Function() OnUi(dialog, Function() Member(Of TextBox)(dialog, "tentativi").Text) = "Attempts left: 3")
+        ' While the wrong PIN is retried, the dialog's workers change it only on its own thread:
+        ' Mono's controls crash otherwise, and with this check they throw at once.
+        Windows.Forms.Control.CheckForIllegalCrossThreadCalls = True
         OnUi(dialog, Sub()
                          Member(Of TextBox)(dialog, "PIN").Text = "0000"
                          Member(Of Button)(dialog, "Button1").PerformClick()
                      End Sub)
         WaitUntil(Function() OnUi(dialog, Function() Member(Of TextBox)(dialog, "tentativi").Text) = "Attempts left: 2")
+        Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
         OnUi(dialog, Sub()
                          Member(Of TextBox)(dialog, "PIN").Text = "1234"
                          Member(Of Button)(dialog, "Button1").PerformClick()

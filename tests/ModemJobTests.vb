@@ -101,6 +101,8 @@ Public Class ModemJobTests
         WriteSettings()
         Click("mnuConnetti")
         Dim dialog As FrmPIN = WaitForm(Of FrmPIN)()
+        ' The PIN is entered once the dialog has read the SIM's state.
+        WaitUntil(Function() OnUi(dialog, Function() Member(Of TextBox)(dialog, "info").Text) = "SIM PIN")
         OnUi(dialog, Sub()
                          Member(Of TextBox)(dialog, "PIN").Text = "1234"
                          Member(Of Button)(dialog, "Button1").PerformClick()

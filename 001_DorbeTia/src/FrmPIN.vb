@@ -78,6 +78,10 @@ Partial Public Class FrmPIN
         Thread1.Start()
     End Sub
 
+    ''' <summary>
+    ''' Reads the SIM state on a worker thread; every change of the dialog is made on the dialog's
+    ''' own thread through Invoke.
+    ''' </summary>
     Private Sub myPIN()
         If RS232.AT("AT+CPIN?", 10, 3, 200) Then
             ' The trailing CRLF keeps this from matching replies such as "SIM PIN2".
@@ -90,33 +94,35 @@ Partial Public Class FrmPIN
                     Catch ex As Exception
                     End Try
                 End If
-                info.Text = "SIM PIN"
-                Me.Text = myRes.GetString("M008")
-                GroupBox1.Text = myRes.GetString("M009") + " PIN"
-                GroupBox2.Text = myRes.GetString("M009") + " PUK"
-                tentativi.Text = myRes.GetString("M010") + " " + QPIN
-                Button1.Enabled = True
-                PIN.Enabled = True
-                Me.Opacity = 100
-                Me.Visible = True
+                Me.Invoke(New MethodInvoker(Sub()
+                                                info.Text = "SIM PIN"
+                                                Me.Text = myRes.GetString("M008")
+                                                GroupBox1.Text = myRes.GetString("M009") + " PIN"
+                                                GroupBox2.Text = myRes.GetString("M009") + " PUK"
+                                                tentativi.Text = myRes.GetString("M010") + " " + QPIN
+                                                Button1.Enabled = True
+                                                PIN.Enabled = True
+                                                Me.Opacity = 100
+                                                Me.Visible = True
+                                            End Sub))
             ElseIf InStr(RS232.Buffer.Text, "SIM PUK" & vbCrLf) Then
                 RS232.AT("AT^SPIC", 10, 3, 200)
-                info.Text = myRes.GetString("M011")
-                Button1.Enabled = True
-                PUK.Enabled = True
-                PIN.Enabled = True
-                GroupBox1.Text = myRes.GetString("M012")
-                GroupBox2.Text = myRes.GetString("M009") + " PUK"
-                tentativi.Text = myRes.GetString("M010") + " " + Split(Split(RS232.Buffer.Text, "^SPIC: ")(1), vbCrLf)(0)
-                Me.Opacity = 100
-                Me.Visible = True
+                Me.Invoke(New MethodInvoker(Sub()
+                                                info.Text = myRes.GetString("M011")
+                                                Button1.Enabled = True
+                                                PUK.Enabled = True
+                                                PIN.Enabled = True
+                                                GroupBox1.Text = myRes.GetString("M012")
+                                                GroupBox2.Text = myRes.GetString("M009") + " PUK"
+                                                tentativi.Text = myRes.GetString("M010") + " " + Split(Split(RS232.Buffer.Text, "^SPIC: ")(1), vbCrLf)(0)
+                                                Me.Opacity = 100
+                                                Me.Visible = True
+                                            End Sub))
             ElseIf InStr(RS232.Buffer.Text, "+CPIN: READY" & vbCrLf) Then
-                Me.DialogResult = Windows.Forms.DialogResult.OK
-                Me.Close()
+                Chiudi(Windows.Forms.DialogResult.OK)
             End If
         Else
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
-            Me.Close()
+            Chiudi(Windows.Forms.DialogResult.Cancel)
         End If
     End Sub
 
@@ -128,28 +134,42 @@ Partial Public Class FrmPIN
         Else
             RS232.AT("AT+CPIN=" + PIN.Text, 2, 1, 200)
         End If
-        PUK.Enabled = False
-        PIN.Enabled = False
+        Me.Invoke(New MethodInvoker(Sub()
+                                        PUK.Enabled = False
+                                        PIN.Enabled = False
+                                    End Sub))
         ' This turns off the SIM PIN lock with the code just entered, so the modem does not ask
         ' for it on the next start.
         If RS232.AT("AT+CLCK=""SC"",0,""" + PIN.Text + """", 20, 1, 200) Then
-            info.Text = "OK! " & myRes.GetString("M014") & "..."
-            ProgressBar1.Maximum = 200
+            Me.Invoke(New MethodInvoker(Sub()
+                                            info.Text = "OK! " & myRes.GetString("M014") & "..."
+                                            ProgressBar1.Maximum = 200
+                                        End Sub))
             ' 200 steps of 100 ms give about 20 seconds for the modem to register before the
             ' dialog closes.
             For i As Integer = 1 To 200
-                ProgressBar1.Value = i
+                Me.Invoke(New MethodInvoker(Sub() ProgressBar1.Increment(1)))
                 Thread.Sleep(100)
             Next
-            Me.DialogResult = Windows.Forms.DialogResult.OK
-            Me.Close()
+            Chiudi(Windows.Forms.DialogResult.OK)
         Else
-            Button1.Enabled = True
-            info.Text = "ERROR!"
+            Me.Invoke(New MethodInvoker(Sub()
+                                            Button1.Enabled = True
+                                            info.Text = "ERROR!"
+                                        End Sub))
             Thread.Sleep(2000)
             ' After 2 seconds the SIM state is read again, so a wrong PIN that blocks the card
             ' switches the dialog to PUK mode.
             myPIN()
         End If
     End Sub
+
+    ''' <summary>Ends the dialog with Result, on the dialog's own thread.</summary>
+    Private Sub Chiudi(ByVal Result As DialogResult)
+        Me.Invoke(New MethodInvoker(Sub()
+                                        Me.DialogResult = Result
+                                        Me.Close()
+                                    End Sub))
+    End Sub
+
 End Class
