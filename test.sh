@@ -19,7 +19,7 @@ for f in sorted(glob.glob('tests/*.vb')):
 PY
 )
 cd tests/bin/Debug/net48
-export MONO_IOMAP=all LD_PRELOAD="$root/stubs/modem/bin/Debug/net48/libwinstub.so"
+export MONO_IOMAP=all MONO_MWF_SCALING=disable LD_PRELOAD="$root/stubs/modem/bin/Debug/net48/libwinstub.so"
 run() {
   rm -f results.xml
   xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe Tests.exe -noappdomain -parallel none -verbose -xml results.xml -method "$1" || true

@@ -226,6 +226,9 @@ Public Class DialogTests
             Assert.Contains(SystemColors.Highlight.ToArgb, pixels("mnuEsci", DrawItemState.Selected))
             Assert.Contains(Color.White.ToArgb, pixels("mnuEsci", DrawItemState.None))
             Assert.Contains(SystemColors.GrayText.ToArgb, pixels("mnuSalva", DrawItemState.None))
+            ' A hidden item, such as the terminal's before "|" is typed, is drawn as nothing.
+            g.Clear(Color.Black)
+            Assert.Equal({Color.Black.ToArgb}, pixels("mnuElettro", DrawItemState.None))
         End Using
     End Sub
 

@@ -106,6 +106,22 @@ Public Class EngineTests
     End Sub
 
     <Fact>
+    Public Sub TheServiceCentrePromptShowsTheNumberInEveryLanguage()
+        Assert.True(Modem.ApriCOM())
+        For Each language As Engine.language In {Engine.language.UK, Engine.language.IT, Engine.language.DE, Engine.language.FR}
+            Modem.Lingua = language
+            Dim done As Func(Of Boolean) = Aside(Function() Modem.CentroServizi())
+            Dim box As Form = WaitForm(Function(f) f.Controls.OfType(Of TextBox).Any AndAlso f.Visible)
+            Dim prompt As Label = box.Controls.OfType(Of Label).First(Function(l) l.Text.Contains("+393359609600"))
+            ' The label grows no wider than its maximum: a longer prompt wraps and cuts the number's line off.
+            Dim width As Integer = OnUi(box, Function() TextRenderer.MeasureText(prompt.Text, prompt.Font).Width)
+            Assert.True(width <= prompt.MaximumSize.Width, language.ToString & ": " & width)
+            Close(box)
+            Assert.True(done())
+        Next
+    End Sub
+
+    <Fact>
     Public Sub PhonebookIsWrittenReadListedAndFormatted()
         Assert.True(Modem.ApriCOM())
         Assert.True(Modem.ScriviRubrica(12, "+39333", "Alarm", True))
@@ -150,6 +166,19 @@ Public Class EngineTests
         Assert.Equal(10, Modem.MemStorageSMS.MaxMemoryStorage)
         Modem.FormatSMS()
         Assert.Empty(SimRecords(Sim, "Sms"))
+    End Sub
+
+    <Fact>
+    Public Sub TheExampleListsEveryStoredSmsAndOnlyThose()
+        StartModem(NewSim("Sms" & vbTab & "1" & vbTab & "REC READ" & vbTab & "+39333111" & vbTab & "26/12/01,10:00:00+00" & vbTab & "First",
+                          "Sms" & vbTab & "4" & vbTab & "REC READ" & vbTab & "+39333444" & vbTab & "26/12/02,11:30:00+00" & vbTab & "Fourth"))
+        Dim info As New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(Folder, "Example.exe") & """")
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        info.WorkingDirectory = Folder
+        Dim output As String = Diagnostics.Process.Start(info).StandardOutput.ReadToEnd
+        ' The example stores one more message, in the first free slot: 2.
+        Assert.Equal({"SMS 1", "SMS 2", "SMS 4"}, output.Split(CChar(vbLf)).Where(Function(l) l.StartsWith("SMS ")).Select(Function(l) l.Split(":"c)(0)))
     End Sub
 
 End Class

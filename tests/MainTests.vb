@@ -174,6 +174,8 @@ Public Class MainTests
     <Fact>
     Public Sub TypingABarRevealsTheTerminalMenu()
         Dim message As String = Nothing
+        ' Hidden until then, also after the language that the window starts in has set the captions.
+        Assert.False(OnUi(W, Function() Control(Of MenuItem)("mnuElettro").Visible OrElse Control(Of MenuItem)("mnuSeparator03").Visible))
         Assert.False(TypeKey(Control(Of TabControl)("TBC1"), "|"c, message))
         Assert.Equal("Terminal is been activated!", message)
         Assert.True(OnUi(W, Function() Control(Of MenuItem)("mnuElettro").Visible))

@@ -30,8 +30,10 @@ Module Example
         Console.WriteLine("IMEI:      " & modem.IMEI)
         Console.WriteLine("Sent:      " & modem.InviaSMS("+39340123456", "Hello from DorbeTia"))
         Console.WriteLine("Stored:    " & modem.SalvaSMS("+39340654321", "Stored by DorbeTia"))
-        For i As Integer = 1 To modem.MemStorageSMS.SpazioOccupato
+        ' Stored messages may leave empty slots between them: every slot is read, the empty ones skipped.
+        For i As Integer = 1 To modem.MemStorageSMS.MaxMemoryStorage
             Dim sms As Engine.ClassSMS = modem.LeggiSMS(i)
+            If sms.Numero = "" Then Continue For
             Console.WriteLine("SMS " & i & ":     " & sms.Numero & " " & sms.Data.ToString("yyyy-MM-dd HH:mm", CultureInfo.InvariantCulture) & " " & sms.Testo)
         Next
         Console.WriteLine("Phonebook (position;number;name):")

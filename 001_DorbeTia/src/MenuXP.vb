@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Owner-drawn menu items: the image in a left margin, then the text; "-" is a separator. Checked
-''' items without an image get a check mark, disabled ones grey text.
+''' items without an image get a check mark, disabled ones grey text, hidden ones nothing.
 ''' </summary>
 Public Class MenuXP
 
@@ -18,6 +18,7 @@ Public Class MenuXP
     End Sub
 
     Public Shared Sub DrawItem(ByVal e As DrawItemEventArgs, ByVal Item As MenuItem, ByVal Image As Image)
+        If Not Item.Visible Then Exit Sub
         Dim g As Graphics = e.Graphics
         Dim r As Rectangle = e.Bounds
         Dim topLevel As Boolean = TypeOf Item.Parent Is MainMenu

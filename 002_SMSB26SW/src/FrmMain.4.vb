@@ -521,6 +521,9 @@ Error_Handler:
     ''' is attached again as the very last step.
     ''' </summary>
     Private Sub Reload()
+        ' Mono shows and hides a menu's items with the menu, so the terminal items keep their own
+        ' state (hidden until "|" is typed) across the hiding below.
+        Dim terminale As Boolean = mnuElettro.Visible
         Menu = Nothing
         mnuFile.Visible = False
         mnuConnessione.Visible = False
@@ -560,6 +563,8 @@ Error_Handler:
         mnuConnessione.Visible = True
         mnuImpostazioni.Visible = True
         mnuOpzioni.Visible = True
+        mnuElettro.Visible = terminale
+        mnuSeparator03.Visible = terminale
         Menu = MainMenu1
     End Sub
 
