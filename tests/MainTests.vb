@@ -37,9 +37,11 @@ Public Class MainTests
             Dim dialog As Form = Confirm()
             WaitUntil(Function() starts.Count > 0, 30)
             Thread.Sleep(1000)
-            ' The preview is closed as its Close button does, so that the next one lays the pages out anew.
-            If dialog IsNot Nothing Then OnUi(dialog, Sub() dialog.Close())
-            If dialog IsNot Nothing Then WaitUntil(Function() Not dialog.Visible, 20)
+            If dialog IsNot Nothing Then
+                ' The preview is closed as its Close button does, so that the next one lays the pages out anew.
+                OnUi(dialog, Sub() dialog.Close())
+                WaitUntil(Function() Not dialog.Visible, 20)
+            End If
         Finally
             RemoveHandler document.PrintPage, count
         End Try
