@@ -111,7 +111,7 @@ Public Class EngineTests
         For Each language As Engine.language In {Engine.language.UK, Engine.language.IT, Engine.language.DE, Engine.language.FR}
             Modem.Lingua = language
             Dim done As Func(Of Boolean) = Aside(Function() Modem.CentroServizi())
-            Dim box As Form = WaitForm(Function(f) f.Controls.OfType(Of TextBox).Any AndAlso f.Visible)
+            Dim box As Form = WaitForm(Function(f) f.Controls.OfType(Of TextBox).Any AndAlso Not TypeOf f Is SMSB26SW.FrmMain)
             Dim prompt As Label = box.Controls.OfType(Of Label).First(Function(l) l.Text.Contains("+393359609600"))
             ' The label grows no wider than its maximum: a longer prompt wraps and cuts the number's line off.
             Dim width As Integer = OnUi(box, Function() TextRenderer.MeasureText(prompt.Text, prompt.Font).Width)
