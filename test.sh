@@ -8,7 +8,8 @@ for project in stubs/modem/Modem.vbproj 001_DorbeTia/example/Example.vbproj test
 done
 # Each test runs in a program of its own: the window is the program's, and Mono's Windows Forms
 # can crash the whole process (at shutdown, or during a run), so one result file a test decides.
-# A test that fails is run once more.
+# A test that fails is run once more; a run that has not ended after five minutes is stopped
+# (its result file, if written, still decides).
 names=$(python3 - <<'PY'
 import re, glob
 for f in sorted(glob.glob('tests/*.vb')):
@@ -22,7 +23,7 @@ cd tests/bin/Debug/net48
 export MONO_IOMAP=all MONO_MWF_SCALING=disable LD_PRELOAD="$root/stubs/modem/bin/Debug/net48/libwinstub.so"
 run() {
   rm -f results.xml
-  xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe Tests.exe -noappdomain -parallel none -verbose -xml results.xml -method "$1" || true
+  xvfb-run -a -s "-screen 0 1280x1024x24" timeout -k 10 300 mono xunit.console.exe Tests.exe -noappdomain -parallel none -verbose -xml results.xml -method "$1" || true
   python3 -c "import sys, xml.etree.ElementTree as E; t = list(E.parse('results.xml').getroot().iter('test')); sys.exit(0 if t and all(x.get('result') == 'Pass' for x in t) else 1)" 2>/dev/null
 }
 passed=0; failed=0

@@ -159,6 +159,7 @@ Public Class ModemJobTests
         AnswerMessage(DialogResult.Yes)
         WaitUntil(Function() OnUi(W, Function() Control(Of ProgressBar)("ProgressBar1").Value) > 2, 30)
         Assert.Equal(Message("M007"), AnswerMessage())
+        WaitUntil(Function() Not Member(Of Thread)(W, "_Formatta").IsAlive AndAlso OnUi(W, Function() Control(Of GroupBox)("GB03").Enabled), 20)
         Assert.Empty(SimRecords(file, "Entry"))
         Assert.Empty(SimRecords(file, "Sms"))
     End Sub
