@@ -112,7 +112,6 @@ Partial Class FrmCOM
         'CBcom
         '
         Me.CBcom.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.CBcom.ItemHeight = 13
         Me.CBcom.Items.AddRange(New Object() {"300", "600", "1200", "2400", "4800", "9600", "14400", "19200", "28800", "38400", "57600", "115200", "230400"})
         Me.CBcom.Location = New System.Drawing.Point(108, 24)
         Me.CBcom.Name = "CBcom"
@@ -144,7 +143,6 @@ Partial Class FrmCOM
         '
         Me.CBflux.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CBflux.Enabled = False
-        Me.CBflux.ItemHeight = 13
         Me.CBflux.Items.AddRange(New Object() {"Xon / Xoff", "Hardware", "Nessuno"})
         Me.CBflux.Location = New System.Drawing.Point(108, 180)
         Me.CBflux.Name = "CBflux"
@@ -156,7 +154,6 @@ Partial Class FrmCOM
         '
         Me.CBstop.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CBstop.Enabled = False
-        Me.CBstop.ItemHeight = 13
         Me.CBstop.Items.AddRange(New Object() {"1", "1,5", "2"})
         Me.CBstop.Location = New System.Drawing.Point(108, 149)
         Me.CBstop.Name = "CBstop"
@@ -168,7 +165,6 @@ Partial Class FrmCOM
         '
         Me.CBparity.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CBparity.Enabled = False
-        Me.CBparity.ItemHeight = 13
         Me.CBparity.Items.AddRange(New Object() {"Pari", "Dispari", "Nessuno", "Indicatore", "Spazio"})
         Me.CBparity.Location = New System.Drawing.Point(108, 118)
         Me.CBparity.Name = "CBparity"
@@ -180,7 +176,6 @@ Partial Class FrmCOM
         '
         Me.CBbit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CBbit.Enabled = False
-        Me.CBbit.ItemHeight = 13
         Me.CBbit.Items.AddRange(New Object() {"5", "6", "7", "8"})
         Me.CBbit.Location = New System.Drawing.Point(108, 87)
         Me.CBbit.Name = "CBbit"
@@ -191,7 +186,6 @@ Partial Class FrmCOM
         'CBbaudrate
         '
         Me.CBbaudrate.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.CBbaudrate.ItemHeight = 13
         Me.CBbaudrate.Items.AddRange(New Object() {"300", "600", "1200", "2400", "4800", "9600", "14400", "19200", "28800", "38400", "57600", "115200", "230400"})
         Me.CBbaudrate.Location = New System.Drawing.Point(108, 56)
         Me.CBbaudrate.Name = "CBbaudrate"
