@@ -40,7 +40,10 @@ Public Class DialogTests
     <Fact>
     Public Sub SerialPortDialogListsThePortsThatOpenAndKeepsWhatApplyWrites()
         File.Delete(SettingsFile)
+        ' The port scan's worker fills the dialog only through the dialog's own thread.
+        Windows.Forms.Control.CheckForIllegalCrossThreadCalls = True
         Dim dialog As FrmCOM = OpenPortDialog()
+        Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
         Assert.Equal(New Object() {"COM3"}, OnUi(dialog, Function() Member(Of ComboBox)(dialog, "CBcom").Items.Cast(Of Object).ToArray))
         OnUi(dialog, Sub()
                          Member(Of ComboBox)(dialog, "CBbaudrate").SelectedItem = "19200"
@@ -98,6 +101,8 @@ Public Class DialogTests
                          Member(Of TextBox)(dialog, "PIN").Text = "0000"
                          Member(Of Button)(dialog, "Button1").PerformClick()
                      End Sub)
+        ' OK stays disabled until the SIM's state has been read again.
+        WaitUntil(Function() OnUi(dialog, Function() Member(Of TextBox)(dialog, "info").Text = "ERROR!" AndAlso Not Member(Of Button)(dialog, "Button1").Enabled), 20)
         WaitUntil(Function() OnUi(dialog, Function() Member(Of TextBox)(dialog, "tentativi").Text) = "Attempts left: 2")
         Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
         OnUi(dialog, Sub()
@@ -168,6 +173,8 @@ Public Class DialogTests
         Dim file As String = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N") & ".txt")
         Later(t, Sub() Member(Of MenuItem)(t, "mnuSalva").PerformClick())
         ChooseFile(Member(Of FileDialog)(t, "dlgSalva"), file)
+        ' The terminal writes the file once its dialog has closed.
+        WaitUntil(Function() IO.File.Exists(file), 10)
         Assert.Contains("TC35i", IO.File.ReadAllText(file))
         OnUi(t, Sub() Member(Of MenuItem)(t, "mnuNuovo").PerformClick())
         Assert.Equal("", OnUi(t, Function() Screen(t).Text))

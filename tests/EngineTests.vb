@@ -76,6 +76,9 @@ Public Class EngineTests
         Dim started As Date = Now
         Assert.False(Modem.AT("AT", 1, 2, 50))
         Assert.InRange((Now - started).TotalSeconds, 2, 8)
+        ' The memory sizes and an SMS give up too, instead of asking again for ever.
+        Assert.Equal(0, Modem.MemStorageSMS.MaxMemoryStorage)
+        Assert.False(Modem.InviaSMS("+39340111", "Hello"))
     End Sub
 
     <Fact>
@@ -154,10 +157,8 @@ Public Class EngineTests
         Assert.True(Modem.InviaSMS("+39340111", "Hello"))
         Assert.Equal("Hello", SimRecords(Sim, "Sent")(0)(3))
         Assert.True(Modem.SalvaSMS("+39340222", "Stored"))
-        ' Data reads the date in the Italian form of the library's time, dd/MM/yy hh.mm.ss.
-        Dim italian As CultureInfo = CType(New CultureInfo("it-IT").Clone, CultureInfo)
-        italian.DateTimeFormat.TimeSeparator = "."
-        Thread.CurrentThread.CurrentCulture = italian
+        ' Data reads the modem's time stamp whatever the culture.
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
         Dim sms As Engine.ClassSMS = Modem.LeggiSMS(1)
         Assert.Equal("+39340222", sms.Numero)
         Assert.Equal("Stored", sms.Testo)

@@ -10,9 +10,12 @@ Public Class MainTests
     <Fact>
     Public Sub SaveWritesAFileThatOpenReadsBack()
         Fill("2468", "+39347123456")
-        Dim file As String = Path.Combine(Path.GetTempPath, "saved " & Guid.NewGuid.ToString("N") & ".B26")
+        ' A name without the extension gets it, and replaces the file of that name.
+        Dim name As String = Path.Combine(Path.GetTempPath, "saved " & Guid.NewGuid.ToString("N"))
+        Dim file As String = name & ".B26"
+        IO.File.WriteAllText(file, "an older file" & vbCrLf)
         Click("mnuSalva")
-        ChooseFile(Control(Of FileDialog)("SaveFileDialog1"), file)
+        ChooseFile(Control(Of FileDialog)("SaveFileDialog1"), name)
         Dim lines() As String = IO.File.ReadAllLines(file)
         Assert.Equal(62, lines.Length)
         Assert.Equal("1;0;2468;1", lines(0))

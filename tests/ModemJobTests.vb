@@ -92,6 +92,12 @@ Public Class ModemJobTests
         Click("mnuConnetti")
         Assert.Equal(Message("M047"), AnswerMessage(Seconds:=90))
         WaitUntil(Function() OnUi(W, Function() Control(Of MenuItem)("mnuConnetti").Enabled), 10)
+
+        ' A SIM that gives no text length is asked three times, then the connect gives up.
+        Sim("NameLength" & vbTab & "0")
+        Click("mnuConnetti")
+        Assert.Equal(Message("M013") & vbCrLf & Message("M014"), AnswerMessage(Seconds:=90))
+        WaitUntil(Function() OnUi(W, Function() Control(Of MenuItem)("mnuCOM").Enabled) AndAlso Not Engine.IsOpen, 10)
     End Sub
 
     <Fact>
@@ -148,6 +154,16 @@ Public Class ModemJobTests
         AnswerMessage(DialogResult.Yes)
         Assert.Equal(Message("M011"), AnswerMessage())
         Assert.Equal("", Text("Txpw"))
+    End Sub
+
+    <Fact>
+    Public Sub AnImportThatCannotReadTheSimGivesM013()
+        Sim("Entry" & vbTab & "11" & vbTab & "+3911" & vbTab & "145" & vbTab & "Door")
+        Connect()
+        Press("btnImporta")
+        AnswerMessage(DialogResult.Yes)
+        Assert.Equal(Message("M013") & vbCrLf & Message("M014"), AnswerMessage())
+        WaitUntil(Function() OnUi(W, Function() Control(Of GroupBox)("GB03").Enabled), 10)
     End Sub
 
     <Fact>

@@ -1,5 +1,4 @@
 Imports System.Globalization
-Imports System.Threading
 Imports DorbeTia
 
 ''' <summary>
@@ -10,11 +9,6 @@ Imports DorbeTia
 Module Example
 
     Sub Main()
-        ' LeggiSMS(...).Data reads the modem's time stamp in the Italian form dd/MM/yy hh.mm.ss.
-        Dim italian As CultureInfo = CType(New CultureInfo("it-IT").Clone, CultureInfo)
-        italian.DateTimeFormat.TimeSeparator = "."
-        Thread.CurrentThread.CurrentCulture = italian
-
         Dim modem As New Engine
         modem.Lingua = Engine.language.UK
         If Not modem.ApriCOM() Then

@@ -25,9 +25,9 @@ Public Class ETip
     Public Shared Sub ShowEditTip(ByVal targetTextBox As TextBox, ByVal title As String, ByVal text As String, _
                                   ByVal tipIcon As BallonTipIcons, ByVal Style As MsgBoxStyle)
         Dim ebt As EDITBALLOONTIP
-        ' Only OS version 5.1 exactly gets the balloon; every other version, older or newer, falls
-        ' back to a message box.
-        If Environment.OSVersion.Version.Major = 5 AndAlso Environment.OSVersion.Version.Minor = 1 Then
+        ' Windows 5.1 (XP) and later get the balloon; older versions and other systems fall back
+        ' to a message box.
+        If Environment.OSVersion.Platform = PlatformID.Win32NT AndAlso Environment.OSVersion.Version >= New Version(5, 1) Then
             ' The edit control checks cbStruct against the structure size it expects.
             ebt.cbStruct = Marshal.SizeOf(GetType(EDITBALLOONTIP))
             ebt.pszText = text

@@ -23,7 +23,7 @@ Public Class Engine
                     Dim anno As String = Split(Split(Split(_SMS, Chr(34))(5), ",")(0), "/")(2)
                     Dim ora As String = Split(Split(Split(_SMS, Chr(34))(5), ",")(1), "+")(0)
                     ora = ora.Replace(":", ".")
-                    Return CDate(anno & "/" & giorno & "/" & mese & " " & ora)
+                    Return Date.ParseExact(anno & "/" & giorno & "/" & mese & " " & ora, "dd/MM/yy HH.mm.ss", Globalization.CultureInfo.InvariantCulture)
                 Catch ex As Exception
                 End Try
             End Get
@@ -69,7 +69,7 @@ Public Class Engine
                 Try
                     Return Split(S, Chr(34))(1)
                 Catch ex As Exception
-                    Return False
+                    Return ""
                 End Try
             End Get
         End Property
@@ -79,7 +79,7 @@ Public Class Engine
                 Try
                     Return Split(S, Chr(34))(3)
                 Catch ex As Exception
-                    Return False
+                    Return ""
                 End Try
             End Get
         End Property
@@ -95,7 +95,7 @@ Public Class Engine
                 Try
                     Return Split(S, Chr(34))(1)
                 Catch ex As Exception
-                    Return False
+                    Return ""
                 End Try
             End Get
         End Property
@@ -133,7 +133,7 @@ Public Class Engine
                 Try
                     Return Split(S, ",")(1)
                 Catch ex As Exception
-                    Return False
+                    Return ""
                 End Try
             End Get
         End Property
@@ -441,16 +441,16 @@ AgainAT:
     End Function
 
     Public Function FormatBook()
-        AT("AT^SPBD=" & Chr(34) & "SM" & Chr(34))
+        Return AT("AT^SPBD=" & Chr(34) & "SM" & Chr(34))
     End Function
 
     Public Function FormatSMS()
         Dim z
-        ' Deletes every index from 1 to the storage size, repeating each deletion until it returns
+        ' Deletes every index from 1 to the storage size; True only when every deletion returns
         ' OK.
+        FormatSMS = True
         For z = 1 To MemStorageSMS.MaxMemoryStorage
-            Do While AT("AT+CMGD=" & z) = False
-            Loop
+            If AT("AT+CMGD=" & z) = False Then FormatSMS = False
         Next
     End Function
 
@@ -458,9 +458,9 @@ AgainAT:
         Get
             Dim tempMem As New MemStorage
 
-            ' Repeats the query until it returns OK before reading Buffer.
-            Do
-            Loop Until AT("AT+CPBS?")
+            ' AT retries the query itself; when it still fails, Buffer holds no reply and every
+            ' value reads as its default.
+            AT("AT+CPBS?")
             tempMem.S = Buffer.Text
 
             Return tempMem
@@ -471,8 +471,7 @@ AgainAT:
         Get
             Dim tempMem As New MemStorage
 
-            Do
-            Loop Until AT("AT+CPMS?")
+            AT("AT+CPMS?")
             tempMem.S = Buffer.Text
 
             Return tempMem
@@ -483,8 +482,7 @@ AgainAT:
         Get
             Dim tempMAX As New MaxAddress
 
-            Do
-            Loop Until AT("AT+CPBW=?")
+            AT("AT+CPBW=?")
             tempMAX.S = Buffer.Text
 
             Return tempMAX
@@ -511,20 +509,23 @@ AgainAT:
                 Me.Buffer.Clear()
                 Write("AT+CMGW=" & Numero & vbCrLf)
 
-                ' These loops have no time limit: they return only when OK or ERROR appears in
-                ' Buffer.
-                Do While 1 = 1
+                ' These loops return when OK or ERROR appears in Buffer, and give up with False
+                ' after 60 seconds without either.
+                Dim fine As Date = Now.AddSeconds(60)
+                Do While Now < fine
 
                     ' The "> " prompt means the modem is waiting for message text; Chr(&H1A),
-                    ' Ctrl-Z, ends the text.
+                    ' Ctrl-Z, ends the text. The modem echoes the text, so its reply is looked for
+                    ' only after that echo.
                     If InStr(Buffer.Text, vbCrLf & "> ") Then
 
+                        Dim inizio As Integer = Buffer.TextLength + Len(Testo) + 1
                         Write(Testo & Chr(&H1A))
 
-                        Do While 1 = 1
-                            If InStr(Buffer.Text, "OK") Then
+                        Do While Now < fine
+                            If InStr(inizio, Buffer.Text, "OK") Then
                                 Return True
-                            ElseIf InStr(Buffer.Text, "ERROR") Then
+                            ElseIf InStr(inizio, Buffer.Text, "ERROR") Then
                                 Return False
                             End If
                         Loop
@@ -549,17 +550,20 @@ AgainAT:
             Me.Buffer.Clear()
             Write("AT+CMGS=" & Numero & vbCrLf)
 
-            Do While 1 = 1
+            ' As in SalvaSMS, the reply is looked for after the echoed text, for 60 seconds.
+            Dim fine As Date = Now.AddSeconds(60)
+            Do While Now < fine
 
                 If InStr(Buffer.Text, vbCrLf & "> ") Then
 
+                    Dim inizio As Integer = Buffer.TextLength + Len(Testo) + 1
                     Write(Testo & Chr(&H1A))
 
-                    Do While 1 = 1
+                    Do While Now < fine
                         ' A successful send is recognised by "+CMGS:", not by "OK".
-                        If InStr(Buffer.Text, "+CMGS:") Then
+                        If InStr(inizio, Buffer.Text, "+CMGS:") Then
                             Return True
-                        ElseIf InStr(Buffer.Text, "ERROR") Then
+                        ElseIf InStr(inizio, Buffer.Text, "ERROR") Then
                             Return False
                         End If
                     Loop
@@ -705,7 +709,7 @@ AgainIMEI:
 
                     Buffer.Text = Buffer.Text.Replace("AT+CPBR=1," & MaxPosition, "")
                     Buffer.Text = Buffer.Text.Replace("+CPBR: ", "")
-                    Buffer.Text = Buffer.Text.Replace("OK", "")
+                    Buffer.Text = Buffer.Text.Replace(vbCrLf & "OK", "")
                     ' The closing quote plus CRLF marks the end of each entry and must become ";"
                     ' before the other line breaks are removed, otherwise entries would run
                     ' together. Example: '+CPBR: 1,"123",129,"Bob"' ends as "1;123;Bob".
@@ -715,10 +719,10 @@ AgainIMEI:
                     Buffer.Text = Buffer.Text.Replace(vbLf, "")
                     Buffer.Text = Buffer.Text.Replace(Chr(34), "")
                     Buffer.Text = Buffer.Text.Replace(";", vbCrLf)
-                    ' 129 and 145 are the type values written by ScriviRubrica; removing them
-                    ' leaves only position, number and name.
-                    Buffer.Text = Buffer.Text.Replace("," & 129, "")
-                    Buffer.Text = Buffer.Text.Replace("," & 145, "")
+                    ' 129 and 145 are the type values written by ScriviRubrica; removing them, with
+                    ' the commas around them, leaves only position, number and name.
+                    Buffer.Text = Buffer.Text.Replace("," & 129 & ",", ",")
+                    Buffer.Text = Buffer.Text.Replace("," & 145 & ",", ",")
                     Buffer.Text = Buffer.Text.Replace(",", ";")
 
                     Dim temp As New StringBuilder

@@ -28,112 +28,116 @@ Public Class FrmCOM
     End Sub
 
     Private Sub FrmCOM_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Me.Close()
+        e.Cancel = False
     End Sub
 
     Private Sub CBcom_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CBcom.SelectedIndexChanged
         BtnApplica.Enabled = True
-        ' The caption number is the list position plus one, not the port number: if only COM3 and
-        ' COM5 are listed, choosing COM5 shows "COM2".
-        If Lingua = language.IT Then Me.Text = "Proprietà - COM" & CBcom.SelectedIndex + 1
-        If Lingua = language.UK Then Me.Text = "Property - COM" & CBcom.SelectedIndex + 1
-        If Lingua = language.DE Then Me.Text = "Eigenschaft - COM" & CBcom.SelectedIndex + 1
-        If Lingua = language.FR Then Me.Text = "Propriété - COM" & CBcom.SelectedIndex + 1
+        If Lingua = language.IT Then Me.Text = "Proprietà - " & CBcom.SelectedItem
+        If Lingua = language.UK Then Me.Text = "Property - " & CBcom.SelectedItem
+        If Lingua = language.DE Then Me.Text = "Eigenschaft - " & CBcom.SelectedItem
+        If Lingua = language.FR Then Me.Text = "Propriété - " & CBcom.SelectedItem
     End Sub
 
     Private Sub CercaCOM()
         Try
-            Select Case Lingua
-                Case language.IT
-                    Me.Text = "Property -"
-                    TabPage1.Text = "Impostazioni della porta"
-                    LbBaudrate.Text = "Bit per secondo:"
-                    LbDatabit.Text = "Bit di dati:"
-                    LbFlowcontrol.Text = "Controllo di flusso:"
-                    LbParity.Text = "Parità:"
-                    LbPorta.Text = "Porta:"
-                    LbStopbit.Text = "Bit di stop:"
-                    BtnAnnulla.Text = "Annulla"
-                    BtnApplica.Text = "Applica"
-                    BtnRipristina.Text = "Ripristina"
-                    BtnOK.Text = "OK"
-                    ' Only item 2 is renamed, so the flow list must keep its designer order. In
-                    ' every language's parity list, index 2 is also the "none" entry that the
-                    ' defaults select.
-                    CBflux.Items(2) = "Nessuno"
-                    CBparity.Items.Clear()
-                    CBparity.Items.AddRange(New Object() {"Pari", "Dispari", "Nessuno", "Indicatore", "Spazio"})
-                    HelpProvider1.SetHelpString(CBcom, "Seleziona la porta di comunicazione COM per la connessione al dispositivo")
-                    HelpProvider1.SetShowHelp(CBcom, True)
-                    HelpProvider1.SetHelpString(CBbaudrate, "Imposta la velocità massima in bit al secondo (bps)")
-                    HelpProvider1.SetShowHelp(CBbaudrate, True)
-                    HelpProvider1.SetHelpString(BtnOK, "Chiude la finestra di dialogo e salva tutte le modifiche apportate")
-                    HelpProvider1.SetShowHelp(BtnOK, True)
-                    HelpProvider1.SetHelpString(BtnAnnulla, "Chiude la finestra di dialogo senza salvare le modifiche apportate")
-                    HelpProvider1.SetShowHelp(BtnAnnulla, True)
-                    HelpProvider1.SetHelpString(BtnApplica, "Salva tutte le modifiche apportate senza chiudere la finestra di dialogo")
-                    HelpProvider1.SetShowHelp(BtnApplica, True)
-                    HelpProvider1.SetHelpString(BtnRipristina, "Ripristina le proprietà in base ad impostazioni predefinite")
-                    HelpProvider1.SetShowHelp(BtnRipristina, True)
+            ' The captions and the lists belong to the dialog's thread, so this worker changes them
+            ' through Invoke and only probes the ports itself. Invoke goes through a control of the
+            ' dialog, since Mono runs a Form's own Invoke on the calling thread.
+            TBC1.Invoke(New MethodInvoker(Sub()
+                Select Case Lingua
+                    Case language.IT
+                        Me.Text = "Property -"
+                        TabPage1.Text = "Impostazioni della porta"
+                        LbBaudrate.Text = "Bit per secondo:"
+                        LbDatabit.Text = "Bit di dati:"
+                        LbFlowcontrol.Text = "Controllo di flusso:"
+                        LbParity.Text = "Parità:"
+                        LbPorta.Text = "Porta:"
+                        LbStopbit.Text = "Bit di stop:"
+                        BtnAnnulla.Text = "Annulla"
+                        BtnApplica.Text = "Applica"
+                        BtnRipristina.Text = "Ripristina"
+                        BtnOK.Text = "OK"
+                        ' Only item 2 is renamed, so the flow list must keep its designer order. In
+                        ' every language's parity list, index 2 is also the "none" entry that the
+                        ' defaults select.
+                        CBflux.Items(2) = "Nessuno"
+                        CBparity.Items.Clear()
+                        CBparity.Items.AddRange(New Object() {"Pari", "Dispari", "Nessuno", "Indicatore", "Spazio"})
+                        HelpProvider1.SetHelpString(CBcom, "Seleziona la porta di comunicazione COM per la connessione al dispositivo")
+                        HelpProvider1.SetShowHelp(CBcom, True)
+                        HelpProvider1.SetHelpString(CBbaudrate, "Imposta la velocità massima in bit al secondo (bps)")
+                        HelpProvider1.SetShowHelp(CBbaudrate, True)
+                        HelpProvider1.SetHelpString(BtnOK, "Chiude la finestra di dialogo e salva tutte le modifiche apportate")
+                        HelpProvider1.SetShowHelp(BtnOK, True)
+                        HelpProvider1.SetHelpString(BtnAnnulla, "Chiude la finestra di dialogo senza salvare le modifiche apportate")
+                        HelpProvider1.SetShowHelp(BtnAnnulla, True)
+                        HelpProvider1.SetHelpString(BtnApplica, "Salva tutte le modifiche apportate senza chiudere la finestra di dialogo")
+                        HelpProvider1.SetShowHelp(BtnApplica, True)
+                        HelpProvider1.SetHelpString(BtnRipristina, "Ripristina le proprietà in base ad impostazioni predefinite")
+                        HelpProvider1.SetShowHelp(BtnRipristina, True)
 
-                Case language.UK
-                    Me.Text = "Property -"
-                    TabPage1.Text = "Port's settings"
-                    LbBaudrate.Text = "Bit rate:"
-                    LbDatabit.Text = "Data bit:"
-                    LbFlowcontrol.Text = "Flow control:"
-                    LbParity.Text = "Parity:"
-                    LbPorta.Text = "Port:"
-                    LbStopbit.Text = "Stop bit:"
-                    BtnAnnulla.Text = "Cancel"
-                    BtnApplica.Text = "Accept"
-                    BtnRipristina.Text = "Default"
-                    BtnOK.Text = "OK"
-                    CBflux.Items(2) = "Nothing"
-                    CBparity.Items.Clear()
-                    CBparity.Items.AddRange(New Object() {"Even", "Odd", "Nothing", "mark", "Space"})
+                    Case language.UK
+                        Me.Text = "Property -"
+                        TabPage1.Text = "Port's settings"
+                        LbBaudrate.Text = "Bit rate:"
+                        LbDatabit.Text = "Data bit:"
+                        LbFlowcontrol.Text = "Flow control:"
+                        LbParity.Text = "Parity:"
+                        LbPorta.Text = "Port:"
+                        LbStopbit.Text = "Stop bit:"
+                        BtnAnnulla.Text = "Cancel"
+                        BtnApplica.Text = "Accept"
+                        BtnRipristina.Text = "Default"
+                        BtnOK.Text = "OK"
+                        CBflux.Items(2) = "Nothing"
+                        CBparity.Items.Clear()
+                        CBparity.Items.AddRange(New Object() {"Even", "Odd", "Nothing", "mark", "Space"})
 
-                Case language.DE
-                    Me.Text = "Eigenschaft -"
-                    TabPage1.Text = "Port's settings"
-                    LbBaudrate.Text = "Bit rate:"
-                    LbDatabit.Text = "Data bit:"
-                    LbFlowcontrol.Text = "Flow control:"
-                    LbParity.Text = "Parity:"
-                    LbPorta.Text = "Port:"
-                    LbStopbit.Text = "Stop bit:"
-                    BtnAnnulla.Text = "Abbrechen"
-                    BtnApplica.Text = "Nehmen Sie"
-                    BtnRipristina.Text = "Default"
-                    BtnOK.Text = "OK"
-                    CBflux.Items(2) = "Nothing"
-                    CBparity.Items.Clear()
-                    CBparity.Items.AddRange(New Object() {"Even", "Odd", "Nothing", "mark", "Space"})
+                    Case language.DE
+                        Me.Text = "Eigenschaft -"
+                        TabPage1.Text = "Port's settings"
+                        LbBaudrate.Text = "Bit rate:"
+                        LbDatabit.Text = "Data bit:"
+                        LbFlowcontrol.Text = "Flow control:"
+                        LbParity.Text = "Parity:"
+                        LbPorta.Text = "Port:"
+                        LbStopbit.Text = "Stop bit:"
+                        BtnAnnulla.Text = "Abbrechen"
+                        BtnApplica.Text = "Nehmen Sie"
+                        BtnRipristina.Text = "Default"
+                        BtnOK.Text = "OK"
+                        CBflux.Items(2) = "Nothing"
+                        CBparity.Items.Clear()
+                        CBparity.Items.AddRange(New Object() {"Even", "Odd", "Nothing", "mark", "Space"})
 
-                Case language.FR
-                    Me.Text = "Propriété -"
-                    TabPage1.Text = "Port's settings"
-                    LbBaudrate.Text = "Bit rate:"
-                    LbDatabit.Text = "Data bit:"
-                    LbFlowcontrol.Text = "Flow control:"
-                    LbParity.Text = "Parity:"
-                    LbPorta.Text = "Port:"
-                    LbStopbit.Text = "Stop bit:"
-                    BtnAnnulla.Text = "Annuler"
-                    BtnApplica.Text = "Acceptez"
-                    BtnRipristina.Text = "Default"
-                    BtnOK.Text = "OK"
-                    CBflux.Items(2) = "Nothing"
-                    CBparity.Items.Clear()
-                    CBparity.Items.AddRange(New Object() {"Even", "Odd", "Nothing", "mark", "Space"})
-            End Select
+                    Case language.FR
+                        Me.Text = "Propriété -"
+                        TabPage1.Text = "Port's settings"
+                        LbBaudrate.Text = "Bit rate:"
+                        LbDatabit.Text = "Data bit:"
+                        LbFlowcontrol.Text = "Flow control:"
+                        LbParity.Text = "Parity:"
+                        LbPorta.Text = "Port:"
+                        LbStopbit.Text = "Stop bit:"
+                        BtnAnnulla.Text = "Annuler"
+                        BtnApplica.Text = "Acceptez"
+                        BtnRipristina.Text = "Default"
+                        BtnOK.Text = "OK"
+                        CBflux.Items(2) = "Nothing"
+                        CBparity.Items.Clear()
+                        CBparity.Items.AddRange(New Object() {"Even", "Odd", "Nothing", "mark", "Space"})
+                End Select
+
+                ' The designer fills CBcom with baud-rate strings, so the list is emptied before port
+                ' names are added.
+                CBcom.Items.Clear()
+            End Sub))
 
             Dim thr As DorbeTia.Engine = New DorbeTia.Engine
             Dim i As Integer
 
-            ' The designer fills CBcom with baud-rate strings, so the list is emptied before port
-            ' names are added.
-            CBcom.Items.Clear()
             ' Only COM1 to COM16 are probed. A port is listed only if it opens at 9600 8N1 and
             ' closes again. Ports that fail are skipped without a message.
             For i = 1 To 16
@@ -141,49 +145,51 @@ Public Class FrmCOM
                     Try
                         thr.Open(i, 9600, 8, MaxRS232.DataParity.Parity_None, MaxRS232.DataStopBit.StopBit_1, 1024) 'If there is any, open
                         thr.Close()
-                        CBcom.Items.Add("COM" & i)
+                        TBC1.Invoke(New MethodInvoker(Sub() CBcom.Items.Add("COM" & i)))
                     Catch ex As Exception
                     End Try
                 End If
             Next
-            If CBcom.Items.Count > 0 Then CBcom.SelectedIndex = 0
+            TBC1.Invoke(New MethodInvoker(Sub()
+                If CBcom.Items.Count > 0 Then CBcom.SelectedIndex = 0
 
-            If File.Exists(System.Windows.Forms.Application.StartupPath & "\Settings.ini") Then
-                Dim streamReader As Stream
-                Dim sr As StreamReader
-                ' FileShare.None makes any other open of the file fail while it is being read.
-                streamReader = File.Open(System.Windows.Forms.Application.StartupPath & "\Settings.ini", FileMode.Open, FileAccess.Read, FileShare.None)
-                sr = New StreamReader(streamReader)
-                Dim Letto As String = sr.ReadToEnd
-                sr.Close()
-                Try
-                    ' Each value is the text after "key = " up to the next CRLF, so the file must
-                    ' use CRLF line ends. For example, "Port = COM3" gives "COM3". A missing key
-                    ' makes the index (1) throw, and the catch below applies the defaults.
-                    CBcom.SelectedItem = Split(Split(Letto, "Port = ")(1), vbCrLf)(0)
-                    CBbaudrate.SelectedItem = Split(Split(Letto, "Baudrate = ")(1), vbCrLf)(0)
-                    CBbit.SelectedItem = Split(Split(Letto, "Databit = ")(1), vbCrLf)(0)
-                    CBparity.SelectedItem = Split(Split(Letto, "Parity = ")(1), vbCrLf)(0)
-                    CBstop.SelectedItem = Split(Split(Letto, "Stopbit = ")(1), vbCrLf)(0)
-                    CBflux.SelectedItem = Split(Split(Letto, "Flowcontrol = ")(1), vbCrLf)(0)
-                Catch ex As Exception
-                    'Se il file è corrotto setta le proprietà in base ad impostazioni predefinite
+                If File.Exists(System.Windows.Forms.Application.StartupPath & "\Settings.ini") Then
+                    Dim streamReader As Stream
+                    Dim sr As StreamReader
+                    ' FileShare.None makes any other open of the file fail while it is being read.
+                    streamReader = File.Open(System.Windows.Forms.Application.StartupPath & "\Settings.ini", FileMode.Open, FileAccess.Read, FileShare.None)
+                    sr = New StreamReader(streamReader)
+                    Dim Letto As String = sr.ReadToEnd
+                    sr.Close()
+                    Try
+                        ' Each value is the text after "key = " up to the next CRLF, so the file must
+                        ' use CRLF line ends. For example, "Port = COM3" gives "COM3". A missing key
+                        ' makes the index (1) throw, and the catch below applies the defaults.
+                        CBcom.SelectedItem = Split(Split(Letto, "Port = ")(1), vbCrLf)(0)
+                        CBbaudrate.SelectedItem = Split(Split(Letto, "Baudrate = ")(1), vbCrLf)(0)
+                        CBbit.SelectedItem = Split(Split(Letto, "Databit = ")(1), vbCrLf)(0)
+                        CBparity.SelectedItem = Split(Split(Letto, "Parity = ")(1), vbCrLf)(0)
+                        CBstop.SelectedItem = Split(Split(Letto, "Stopbit = ")(1), vbCrLf)(0)
+                        CBflux.SelectedItem = Split(Split(Letto, "Flowcontrol = ")(1), vbCrLf)(0)
+                    Catch ex As Exception
+                        'Se il file è corrotto setta le proprietà in base ad impostazioni predefinite
+                        CBbaudrate.SelectedIndex = 5
+                        ' Only the five settings are reset here. The port keeps whatever was selected
+                        ' before the failing key.
+                        CBbit.SelectedIndex = 3
+                        CBflux.SelectedIndex = 2
+                        CBparity.SelectedIndex = 2
+                        CBstop.SelectedIndex = 0
+                    End Try
+                Else
+                    'Se il file non esiste setta le proprietà in base ad impostazioni predefinite
                     CBbaudrate.SelectedIndex = 5
-                    ' Only the five settings are reset here. The port keeps whatever was selected
-                    ' before the failing key.
                     CBbit.SelectedIndex = 3
                     CBflux.SelectedIndex = 2
                     CBparity.SelectedIndex = 2
                     CBstop.SelectedIndex = 0
-                End Try
-            Else
-                'Se il file non esiste setta le proprietà in base ad impostazioni predefinite
-                CBbaudrate.SelectedIndex = 5
-                CBbit.SelectedIndex = 3
-                CBflux.SelectedIndex = 2
-                CBparity.SelectedIndex = 2
-                CBstop.SelectedIndex = 0
-            End If
+                End If
+            End Sub))
         Catch ex As Exception
         End Try
 

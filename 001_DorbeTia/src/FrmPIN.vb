@@ -106,7 +106,13 @@ Partial Public Class FrmPIN
                                                 Me.Visible = True
                                             End Sub))
             ElseIf InStr(RS232.Buffer.Text, "SIM PUK" & vbCrLf) Then
+                Dim QPUK As String = ""
                 RS232.AT("AT^SPIC", 10, 3, 200)
+                Try
+                    ' As for the PIN, a missing "^SPIC: " reply leaves the count blank.
+                    QPUK = Split(Split(RS232.Buffer.Text, "^SPIC: ")(1), vbCrLf)(0)
+                Catch ex As Exception
+                End Try
                 Me.Invoke(New MethodInvoker(Sub()
                                                 info.Text = myRes.GetString("M011")
                                                 Button1.Enabled = True
@@ -114,12 +120,15 @@ Partial Public Class FrmPIN
                                                 PIN.Enabled = True
                                                 GroupBox1.Text = myRes.GetString("M012")
                                                 GroupBox2.Text = myRes.GetString("M009") + " PUK"
-                                                tentativi.Text = myRes.GetString("M010") + " " + Split(Split(RS232.Buffer.Text, "^SPIC: ")(1), vbCrLf)(0)
+                                                tentativi.Text = myRes.GetString("M010") + " " + QPUK
                                                 Me.Opacity = 100
                                                 Me.Visible = True
                                             End Sub))
             ElseIf InStr(RS232.Buffer.Text, "+CPIN: READY" & vbCrLf) Then
                 Chiudi(Windows.Forms.DialogResult.OK)
+            Else
+                ' Any other state, such as "SIM PIN2", is not one this dialog can answer.
+                Chiudi(Windows.Forms.DialogResult.Cancel)
             End If
         Else
             Chiudi(Windows.Forms.DialogResult.Cancel)
@@ -154,12 +163,12 @@ Partial Public Class FrmPIN
             Chiudi(Windows.Forms.DialogResult.OK)
         Else
             Me.Invoke(New MethodInvoker(Sub()
-                                            Button1.Enabled = True
                                             info.Text = "ERROR!"
                                         End Sub))
             Thread.Sleep(2000)
             ' After 2 seconds the SIM state is read again, so a wrong PIN that blocks the card
-            ' switches the dialog to PUK mode.
+            ' switches the dialog to PUK mode; myPIN enables OK again, so no second send starts
+            ' before it.
             myPIN()
         End If
     End Sub

@@ -158,6 +158,7 @@ Public Class FrmTerminal
         Catch ex As Exception
             MessageBox.Show("An error occurred while trying to load the document for Print Preview. Make sure you currently have access to a printer. A printer must be connected and accessible for Print Preview to work.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+        previewDlg.Dispose()
 
     End Sub
 
@@ -229,6 +230,8 @@ Public Class FrmTerminal
 
         ' Remember the last character printed.
         _printLength += charsOnPage
+        f.Dispose()
+        format.Dispose()
 
         ' Check for following pages.
         If _printLength < Terminal.Text.Length Then

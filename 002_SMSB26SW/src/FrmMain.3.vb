@@ -589,13 +589,13 @@ Partial Public Class FrmMain
         '
         'OpenFileDialog1
         '
-        Me.OpenFileDialog1.DefaultExt = "Setting's File|*.B26"
+        Me.OpenFileDialog1.DefaultExt = "B26"
         Me.OpenFileDialog1.Filter = "Setting's File|*.B26"
         '
         'SaveFileDialog1
         '
         Me.SaveFileDialog1.AddExtension = False
-        Me.SaveFileDialog1.DefaultExt = "Setting's File|*.B26"
+        Me.SaveFileDialog1.DefaultExt = "B26"
         Me.SaveFileDialog1.Filter = "Setting's File|*.B26"
         Me.SaveFileDialog1.OverwritePrompt = False
         '

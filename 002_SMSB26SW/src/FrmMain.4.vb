@@ -5,6 +5,8 @@ Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
     Private Sub Importa()
+        ' A failed read ends the import in Error_Handler, which clears the fields and reports it.
+        On Error GoTo Error_Handler
         ' Importa waits one second, then blocks until _Campo has ended if it was started, so no
         ' entry is read while that thread still runs. With _Campo unset, the pause is the only
         ' wait.
@@ -64,8 +66,9 @@ Partial Public Class FrmMain
                 Dim ch As Char
                 For Each ch In NrOperatore
                     If Not Char.IsNumber(ch) Then Exit For
-                    Me.Txpw.Text = NrOperatore
                 Next
+                ' ch is the first character that is not a digit, or the last one when all are.
+                If Char.IsNumber(ch) Then Me.Txpw.Text = NrOperatore
 
             End If
         End With
@@ -501,7 +504,7 @@ Error_Handler:
     ''' </summary>
     Private Sub Centroservizi()
         Timer2.Stop()
-        If _Campo.IsAlive Then Thread.CurrentThread.Join(1000)
+        If _Campo.IsAlive Then _Campo.Join()
         Do
             Thread.Sleep(300)
             Me.Enabled = False

@@ -90,9 +90,9 @@ Partial Public Class FrmMain
         ' Line breaks become ";" before splitting, so lines and ";" fields form one flat list. For
         ' example, "1234;1" + CRLF + "+39347123456" gives {"1234", "1", "+39347123456"}.
         InfoTXT = myReader.ReadToEnd.Replace(vbCrLf, ";")
+        myReader.Close()
         Dim info() As String = Split(InfoTXT, ";")
         Aprifile(info)
-        myReader.Close()
       End If
     Catch Ex As Exception
       MsgBox(Ex.Message, MsgBoxStyle.Exclamation)
@@ -203,9 +203,9 @@ Partial Public Class FrmMain
           myStream = File.Open(OpenFileDialog1.FileName, FileMode.Open, FileAccess.Read, FileShare.None)
           Dim myReader As StreamReader = New StreamReader(myStream)
           InfoTXT = myReader.ReadToEnd.Replace(vbCrLf, ";")
+          myReader.Close()
           Dim info() As String = Split(InfoTXT, ";")
           Aprifile(info)
-          myReader.Close()
         Catch Ex As Exception
           MsgBox(Ex.Message, MsgBoxStyle.Exclamation)
         End Try

@@ -46,12 +46,8 @@ Partial Public Class FrmMain
                 .TI1NS11.Text = OFile(10)
                 .TI1TS11.Text = OFile(11)
                 .CI11S1.Checked = CBool(OFile(9))
+                CaricaFile(.TI1TS11)
             End If
-
-            ' This load sits outside the tag check, so it runs even when record 11 did not match.
-            ' In that case it gets whatever the box held before. Every other slot loads only
-            ' inside its own check.
-            CaricaFile(.TI1TS11)
 
             ' The text box is set before CaricaFile is given it. Moving the call above the
             ' assignment would pass the previous text.

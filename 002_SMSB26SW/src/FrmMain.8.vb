@@ -5,9 +5,8 @@ Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
     Private Sub SaveFileDialog1_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SaveFileDialog1.FileOk
-        ' EndsWith is case-sensitive here, so a name ending in ".b26" is not matched and gets
-        ' ".B26" added.
-        If SaveFileDialog1.FileName.EndsWith(".B26") Then
+        ' A name ending in ".B26", in any case, is kept; any other gets ".B26" added.
+        If SaveFileDialog1.FileName.EndsWith(".B26", StringComparison.OrdinalIgnoreCase) Then
             If System.IO.File.Exists(SaveFileDialog1.FileName) Then
                 ' OpenMode.Append keeps existing content, so the old file is deleted first to make
                 ' the save replace it rather than extend it.
@@ -15,6 +14,9 @@ Partial Public Class FrmMain
             End If
             FileOpen(FreeFile(), SaveFileDialog1.FileName, OpenMode.Append)
         Else
+            If System.IO.File.Exists(SaveFileDialog1.FileName & ".B26") Then
+                System.IO.File.Delete(SaveFileDialog1.FileName & ".B26")
+            End If
             FileOpen(FreeFile(), SaveFileDialog1.FileName & ".B26", OpenMode.Append)
         End If
         ' Rows 1 and 2 read controls on this form. Every member starting with a dot belongs to

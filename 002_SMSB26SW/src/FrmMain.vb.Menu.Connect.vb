@@ -103,12 +103,14 @@ Partial Public Class FrmMain
 		Timer1.Start()                                  ' avvia timer segnalazione connessione
 		' The Do block exists so that any failed step can leave with Exit Do and fall through to
 		' the menu reset after Loop. The success path leaves with Exit Sub, so that reset runs
-		' only after a failure.
+		' only after a failure. A SIM that gives no text length is asked again from the port up,
+		' three times in all.
+		Dim tentativi As Integer
 		Do
 			If RS232.ApriCOM = False Then
 				SpegniTimer()
-				' Style 16 + 32 combines the Critical and Question icon flags on an OK-only box.
-				MsgBox(lng.GetString("M047"), 16 + 32, lng.GetString("M008"))
+				' Style 16 is the Critical icon on an OK-only box.
+				MsgBox(lng.GetString("M047"), 16 + 0, lng.GetString("M008"))
 				Exit Do
 			End If
 
@@ -120,6 +122,7 @@ Partial Public Class FrmMain
 			If RS232.PIN = False Then
 				SpegniTimer()
 				MsgBox(lng.GetString("M049"), 16 + 0, lng.GetString("M008"))
+				RS232.Close()
 				Exit Do
 			End If
 			SBP2.Text = lng.GetString("M048")
@@ -136,7 +139,7 @@ Partial Public Class FrmMain
 			SMSlib1.MaxTex = RS232.MaxPhonebookChars.MaxText
 
 			' When MaxTex is 0 the block does not exit, and the loop starts again from opening the
-			' port.
+			' port, until the third pass.
 			If SMSlib1.MaxTex <> 0 Then
 				SMSlib1.AggiornaNumber()
 				' Campo runs synchronously here on the calling thread, not through _Campo.
@@ -146,7 +149,7 @@ Partial Public Class FrmMain
 				' application, not just the connection. A value of 0, or of 7 and above, passes
 				' through.
 				If (MemStorageSMS > 0 And MemStorageSMS < 7) Then ' 20050406 richiesta
-					MsgBox(lng.GetString("M002") & (vbCrLf) & lng.GetString("M003") & (vbCrLf) & lng.GetString("M004"), 0 + 16 + 32, Nothing)
+					MsgBox(lng.GetString("M002") & (vbCrLf) & lng.GetString("M003") & (vbCrLf) & lng.GetString("M004"), 0 + 16 + 0, Nothing)
 					End
 				End If
 
@@ -158,6 +161,13 @@ Partial Public Class FrmMain
 				' Timer2 starts only after a complete connect. Disconnetti stops it.
 				Timer2.Start()                                          ' timer segnala Device Lock
 				Exit Sub
+			End If
+			tentativi += 1
+			If tentativi = 3 Then
+				SpegniTimer()
+				MsgBox(lng.GetString("M013") & vbCrLf & lng.GetString("M014"), 16 + 0, lng.GetString("M008"))
+				RS232.Close()
+				Exit Do
 			End If
 		Loop
 		' This is reached only after a failed step. It lets the user pick another port and try
@@ -258,13 +268,16 @@ Partial Public Class FrmMain
 		If _Campo.IsAlive Then _Campo.Join()
 		' This is a fixed one-second pause between the end of Campo and the first format command.
 		Thread.Sleep(1000)
-		' The phonebook is cleared first and the SMS memory second. Neither result is checked, and
-		' the success message is always shown.
-		RS232.FormatBook()
-		RS232.FormatSMS()
+		' The phonebook is cleared first and the SMS memory second. The success message is shown
+		' only when both succeed.
+		Dim formattata As Boolean = RS232.FormatBook() And RS232.FormatSMS()
 
 		SpegniTimer()
-		MsgBox(lng.GetString("M007"), 0 + 64 + 0, lng.GetString("M008"))
+		If formattata Then
+			MsgBox(lng.GetString("M007"), 0 + 64 + 0, lng.GetString("M008"))
+		Else
+			MsgBox(lng.GetString("M014"), MsgBoxStyle.Exclamation, lng.GetString("M008"))
+		End If
 		Finestre(True)
 		mnuElettro.Enabled = True
 		mnuNum.Enabled = True

@@ -21,9 +21,13 @@ Public Class TransparentLabel
         Dim bitMap As New Bitmap(Me.Width, Me.Height)
         Dim bitMapGRFX As Graphics = Graphics.FromImage(bitMap)
         ' Set the Bitmap Background Color
-        bitMapGRFX.FillRectangle(New SolidBrush(Color.DeepPink), New Rectangle(0, 0, Me.Width, Me.Height))
-        ' Draw the Control mask
-        bitMapGRFX.DrawImage(Image.Images(i), 0, 0)
+        Using brush As New SolidBrush(Color.DeepPink)
+            bitMapGRFX.FillRectangle(brush, New Rectangle(0, 0, Me.Width, Me.Height))
+        End Using
+        ' Draw the Control mask; Images(i) gives a new copy of the image on each call.
+        Using mask As System.Drawing.Image = Image.Images(i)
+            bitMapGRFX.DrawImage(mask, 0, 0)
+        End Using
 
         ' Copy pixel containing the color
         ' Allocate a path for input.
@@ -46,8 +50,12 @@ Public Class TransparentLabel
             Next y
         Next x
         ''  Set bitMap with the ForeColor
-        bitMapGRFX.FillRectangle(New SolidBrush(Me.ForeColor), New Rectangle(0, 0, Me.Width, Me.Height))
-        Me.CreateGraphics().DrawImage(Image.Images(i), 0, 0)
+        Using brush As New SolidBrush(Me.ForeColor)
+            bitMapGRFX.FillRectangle(brush, New Rectangle(0, 0, Me.Width, Me.Height))
+        End Using
+        Using labelGRFX As Graphics = Me.CreateGraphics(), mask As System.Drawing.Image = Image.Images(i)
+            labelGRFX.DrawImage(mask, 0, 0)
+        End Using
         Dim labelRegion As New Region(New Rectangle(0, 0, Me.Width, Me.Height))
 
         ' Exclude transparent path from rectangle region
@@ -59,5 +67,6 @@ Public Class TransparentLabel
     Protected Overrides Sub OnForeColorChanged(ByVal e As EventArgs)
         '' Redraw the label on ColorChange
         Me.Refresh()
+        MyBase.OnForeColorChanged(e)
     End Sub
 End Class
