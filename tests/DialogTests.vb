@@ -54,7 +54,8 @@ Public Class DialogTests
         Assert.Equal("9600", OnUi(dialog, Function() Member(Of ComboBox)(dialog, "CBbaudrate").SelectedItem))
         Assert.Contains("Baudrate = 19200", File.ReadAllText(SettingsFile))
         OnUi(dialog, Sub() Member(Of Button)(dialog, "BtnAnnulla").PerformClick())
-        WaitUntil(Function() Not dialog.Visible, 10)
+        ' The menu is clicked again only once the dialog's modal loop has ended.
+        WaitUntil(Function() Not dialog.Visible AndAlso Not dialog.Modal, 10)
 
         dialog = OpenPortDialog()
         Assert.Equal("19200", OnUi(dialog, Function() Member(Of ComboBox)(dialog, "CBbaudrate").SelectedItem))
