@@ -3,7 +3,7 @@
 set -euo pipefail
 root=$(cd "$(dirname "$0")" && pwd)
 cd "$root"
-for project in stubs/modem/Modem.vbproj 001_DorbeTia/example/Example.vbproj tests/Tests.vbproj; do
+for project in stubs/modem/Modem.vbproj DorbeTia/example/Example.vbproj tests/Tests.vbproj; do
   dotnet build -nologo -v quiet -clp:ErrorsOnly "$project"
 done
 # Each test runs in a program of its own: the window is the program's, and Mono's Windows Forms
