@@ -299,7 +299,7 @@ Partial Public Class FrmMain
           ' The progress value is the index after the first "AT+CMGD=" in the port buffer, read up
           ' to the carriage return. For example, "AT+CMGD=7" followed by CR gives 7. If the marker
           ' is missing, indexing the split throws, and the empty Catch leaves the bar unchanged.
-          ProgressBar1.Value = Split(Split(RS232.Buffer.Text, "AT+CMGD=")(1), Chr(13))(0)
+          ProgressBar1.Value = Split(Split(RS232.Buffer.Text, "AT+CMGD=")(1), vbCr)(0)
         ElseIf _Connetti.IsAlive Then
           ProgressBar1.Increment(1)
         End If

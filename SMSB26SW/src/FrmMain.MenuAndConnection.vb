@@ -109,8 +109,7 @@ Partial Public Class FrmMain
 		Do
 			If RS232.ApriCOM = False Then
 				SpegniTimer()
-				' Style 16 is the Critical icon on an OK-only box.
-				MsgBox(lng.GetString("M047"), 16 + 0, lng.GetString("M008"))
+				MsgBox(lng.GetString("M047"), MsgBoxStyle.Critical, lng.GetString("M008"))
 				Exit Do
 			End If
 
@@ -121,7 +120,7 @@ Partial Public Class FrmMain
 
 			If RS232.PIN = False Then
 				SpegniTimer()
-				MsgBox(lng.GetString("M049"), 16 + 0, lng.GetString("M008"))
+				MsgBox(lng.GetString("M049"), MsgBoxStyle.Critical, lng.GetString("M008"))
 				RS232.Close()
 				Exit Do
 			End If
@@ -149,7 +148,7 @@ Partial Public Class FrmMain
 				' application, not just the connection. A value of 0, or of 7 and above, passes
 				' through.
 				If (MemStorageSMS > 0 And MemStorageSMS < 7) Then ' 20050406 richiesta
-					MsgBox(lng.GetString("M002") & (vbCrLf) & lng.GetString("M003") & (vbCrLf) & lng.GetString("M004"), 0 + 16 + 0, Nothing)
+					MsgBox(lng.GetString("M002") & vbCrLf & lng.GetString("M003") & vbCrLf & lng.GetString("M004"), MsgBoxStyle.Critical, Nothing)
 					End
 				End If
 
@@ -165,7 +164,7 @@ Partial Public Class FrmMain
 			tentativi += 1
 			If tentativi = 3 Then
 				SpegniTimer()
-				MsgBox(lng.GetString("M013") & vbCrLf & lng.GetString("M014"), 16 + 0, lng.GetString("M008"))
+				MsgBox(lng.GetString("M013") & vbCrLf & lng.GetString("M014"), MsgBoxStyle.Critical, lng.GetString("M008"))
 				RS232.Close()
 				Exit Do
 			End If
@@ -274,7 +273,7 @@ Partial Public Class FrmMain
 
 		SpegniTimer()
 		If formattata Then
-			MsgBox(lng.GetString("M007"), 0 + 64 + 0, lng.GetString("M008"))
+			MsgBox(lng.GetString("M007"), MsgBoxStyle.Information, lng.GetString("M008"))
 		Else
 			MsgBox(lng.GetString("M014"), MsgBoxStyle.Exclamation, lng.GetString("M008"))
 		End If
@@ -751,7 +750,7 @@ Partial Public Class FrmMain
 
 			' This is reached only when every attempted write succeeded.
 			SpegniTimer()
-			MsgBox(lng.GetString("M009"), 0 + 64 + 0, lng.GetString("M010"))
+			MsgBox(lng.GetString("M009"), MsgBoxStyle.Information, lng.GetString("M010"))
 			Finestre(True)
 			mnuElettro.Enabled = True
 			mnuNum.Enabled = True
