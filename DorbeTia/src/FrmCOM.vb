@@ -135,16 +135,16 @@ Public Class FrmCOM
                 CBcom.Items.Clear()
             End Sub))
 
-            Dim thr As DorbeTia.Engine = New DorbeTia.Engine
+            Dim probe As DorbeTia.Engine = New DorbeTia.Engine
             Dim i As Integer
 
             ' Only COM1 to COM16 are probed. A port is listed only if it opens at 9600 8N1 and
             ' closes again. Ports that fail are skipped without a message.
             For i = 1 To 16
-                If thr.IsPortAvailable(i) Then
+                If probe.IsPortAvailable(i) Then
                     Try
-                        thr.Open(i, 9600, 8, MaxRS232.DataParity.Parity_None, MaxRS232.DataStopBit.StopBit_1, 1024) 'If there is any, open
-                        thr.Close()
+                        probe.Open(i, 9600, 8, MaxRS232.DataParity.Parity_None, MaxRS232.DataStopBit.StopBit_1, 1024) 'If there is any, open
+                        probe.Close()
                         TBC1.Invoke(New MethodInvoker(Sub() CBcom.Items.Add("COM" & i)))
                     Catch ex As Exception
                     End Try
@@ -154,11 +154,11 @@ Public Class FrmCOM
                 If CBcom.Items.Count > 0 Then CBcom.SelectedIndex = 0
 
                 If File.Exists(System.Windows.Forms.Application.StartupPath & "\Settings.ini") Then
-                    Dim streamReader As Stream
+                    Dim fileStream As Stream
                     Dim sr As StreamReader
                     ' FileShare.None makes any other open of the file fail while it is being read.
-                    streamReader = File.Open(System.Windows.Forms.Application.StartupPath & "\Settings.ini", FileMode.Open, FileAccess.Read, FileShare.None)
-                    sr = New StreamReader(streamReader)
+                    fileStream = File.Open(System.Windows.Forms.Application.StartupPath & "\Settings.ini", FileMode.Open, FileAccess.Read, FileShare.None)
+                    sr = New StreamReader(fileStream)
                     Dim Letto As String = sr.ReadToEnd
                     sr.Close()
                     Try
@@ -222,25 +222,25 @@ Public Class FrmCOM
             If File.Exists(System.Windows.Forms.Application.StartupPath & "\Settings.ini") Then
                 File.Delete(System.Windows.Forms.Application.StartupPath & "\Settings.ini")
             Else
-                Dim streamReader As Stream
-                Dim sr As StreamWriter
-                streamReader = File.Create(System.Windows.Forms.Application.StartupPath & "\Settings.ini")
-                sr = New StreamWriter(streamReader)
+                Dim fileStream As Stream
+                Dim sw As StreamWriter
+                fileStream = File.Create(System.Windows.Forms.Application.StartupPath & "\Settings.ini")
+                sw = New StreamWriter(fileStream)
 
                 Try
                     ' Key names and the "key = value" form must match the parsing in CercaCOM. If
                     ' a list has no selection, ToString throws. The catch then closes the writer,
                     ' leaving only the lines written before it.
-                    sr.Write("Port = " & CBcom.SelectedItem.ToString & vbCrLf)
-                    sr.Write("Baudrate = " & CBbaudrate.SelectedItem.ToString & vbCrLf)
-                    sr.Write("Databit = " & CBbit.SelectedItem.ToString & vbCrLf)
-                    sr.Write("Parity = " & CBparity.SelectedItem.ToString & vbCrLf)
-                    sr.Write("Stopbit = " & CBstop.SelectedItem.ToString & vbCrLf)
-                    sr.Write("Flowcontrol = " & CBflux.SelectedItem.ToString & vbCrLf)
+                    sw.Write("Port = " & CBcom.SelectedItem.ToString & vbCrLf)
+                    sw.Write("Baudrate = " & CBbaudrate.SelectedItem.ToString & vbCrLf)
+                    sw.Write("Databit = " & CBbit.SelectedItem.ToString & vbCrLf)
+                    sw.Write("Parity = " & CBparity.SelectedItem.ToString & vbCrLf)
+                    sw.Write("Stopbit = " & CBstop.SelectedItem.ToString & vbCrLf)
+                    sw.Write("Flowcontrol = " & CBflux.SelectedItem.ToString & vbCrLf)
 
-                    sr.Close()
+                    sw.Close()
                 Catch ex As Exception
-                    sr.Close()
+                    sw.Close()
                 End Try
                 Exit Do
             End If

@@ -83,7 +83,7 @@ Public Class FrmTerminal
 
     End Sub
 
-    Private Sub btnColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuColor.Click
+    Private Sub mnuColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuColor.Click
 
         ' The dialog opens on the current colour; Cancel leaves the text box unchanged.
         dlgColor.Color = Terminal.ForeColor
@@ -94,7 +94,7 @@ Public Class FrmTerminal
 
     End Sub
 
-    Private Sub btnFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFont.Click
+    Private Sub mnuFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFont.Click
 
         dlgFont.Font = Terminal.Font
         'mostra le common dialog
@@ -103,7 +103,7 @@ Public Class FrmTerminal
         End If
 
     End Sub
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSfondo.Click
+    Private Sub mnuSfondo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSfondo.Click
 
         dlgColor.Color = Terminal.BackColor
         'Mostra le common dialog
@@ -134,7 +134,7 @@ Public Class FrmTerminal
 
     End Sub
 
-    Private Sub btnPrintDialog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStampa.Click
+    Private Sub mnuStampa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStampa.Click
 
         ' Initialize the PrintDialog and print the file.
         Dim printDlg As New PrintDialog
@@ -145,7 +145,7 @@ Public Class FrmTerminal
 
     End Sub
 
-    Private Sub btnPrintPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAnteprima.Click
+    Private Sub mnuAnteprima_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAnteprima.Click
 
         'Show the PrintPreviewDialog and the document to view.
         Dim previewDlg As New PrintPreviewDialog
@@ -162,7 +162,7 @@ Public Class FrmTerminal
 
     End Sub
 
-    Private Sub btnPageSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPagina.Click
+    Private Sub mnuPagina_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPagina.Click
 
         'Show the PageSetupDialog
         Dim PageSetupDialog1 As New PageSetupDialog
@@ -181,7 +181,7 @@ Public Class FrmTerminal
     ''' Called once per page. _printLength carries the offset of the next unprinted character
     ''' between calls, so printing always resumes where the last page stopped.
     ''' </summary>
-    Private Sub pdoc_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+    Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
         ' Printing always uses this fixed font, not the font chosen for the text box.
         Dim f As New Font("Microsoft Sans Serif", 12)

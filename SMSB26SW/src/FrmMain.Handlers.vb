@@ -152,7 +152,7 @@ Partial Public Class FrmMain
 
 #Region " * Form Load *"
 
-  Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+  Private Sub FrmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     btnImporta.Controls.Add(New TransparentLabel(ImageList2, 1))
     btnInvia.Controls.Add(New TransparentLabel(ImageList2, 0))
     btnFormatta.Controls.Add(New TransparentLabel(ImageList2, 2))
@@ -220,7 +220,7 @@ Partial Public Class FrmMain
 
 #Region " * Form Close *"
 
-  Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+  Private Sub FrmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
     Disconnetti()
     Dim myStream As Stream
     myStream = File.Open(Application.StartupPath & "\Language.dat", FileMode.Create, FileAccess.ReadWrite, FileShare.None)
@@ -488,7 +488,7 @@ Partial Public Class FrmMain
         If _Importa.IsAlive = False Then
           Finestre(False)
           _Importa = New Thread(AddressOf Importa)
-          _Importa.Name = "Invia"
+          _Importa.Name = "Importa"
           _Importa.Start()
         End If
       End If

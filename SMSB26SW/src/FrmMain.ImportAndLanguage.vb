@@ -502,7 +502,7 @@ Error_Handler:
     ''' is no upper bound on this wait. Timer2 is stopped for the whole wait and started again only
     ''' as the last step.
     ''' </summary>
-    Private Sub Centroservizi()
+    Private Sub CentroServizi()
         Timer2.Stop()
         If _Campo.IsAlive Then _Campo.Join()
         Do

@@ -23,14 +23,14 @@ Partial Public Class FrmMain
         TxPRINT.Clear()
         TestodiStampa(TxPRINT)
         ' Reset for every print job so printing restarts from the first character.
-        nPagine = 0
+        _printLength = 0
     End Sub
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         ' The returned value becomes the start offset for the next page.
-        nPagine = TxPRINT.FormatRange(False, e, nPagine, TxPRINT.TextLength)
+        _printLength = TxPRINT.FormatRange(False, e, _printLength, TxPRINT.TextLength)
         ' Pages keep coming until the offset reaches the end of the text.
-        If nPagine < TxPRINT.TextLength Then
+        If _printLength < TxPRINT.TextLength Then
             'Indico che vi sono ulteriori pagine da stampare
             e.HasMorePages = True
         Else

@@ -90,7 +90,7 @@ Partial Public Class FrmMain
     Private Backdoor As New System.Text.StringBuilder
     Private SMSlib1 As New Smslib.Smslib
     Private WithEvents RS232 As New DorbeTia.Engine
-    Private nPagine As Integer
+    Private _printLength As Integer
 
     ''' <summary>
     ''' This is Nothing until it is set to one of the four managers below, and any lookup made
@@ -116,7 +116,7 @@ Partial Public Class FrmMain
     Private _Disconnetti As New System.Threading.Thread(AddressOf Disconnetti)
     Private _Importa As New System.Threading.Thread(AddressOf Importa)
     Private _Campo As New System.Threading.Thread(AddressOf Campo)
-    Private _CentroServizi As New System.Threading.Thread(AddressOf Centroservizi)
+    Private _CentroServizi As New System.Threading.Thread(AddressOf CentroServizi)
 
     Private RefreshLista As Integer
     Private MemStorageBook As Integer
