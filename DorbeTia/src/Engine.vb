@@ -659,7 +659,6 @@ AgainAT:
         Get
 ' A parse failure repeats the query with no limit; a failed command returns Nothing.
 AgainIMEI:
-1:
             Try
                 If AT("AT+GSN") Then
                     Return Split(Buffer.Text, vbCrLf)(1)

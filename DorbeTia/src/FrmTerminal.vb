@@ -315,7 +315,6 @@ Public Class FrmTerminal
     Private Sub CapsLock(ByVal enable As Boolean)
 
         'Dichiara le variabili necessarie
-        Dim state As Boolean
         Dim os As OSVERSIONINFO
         ' 256 entries, one per virtual key, as GetKeyboardState and SetKeyboardState expect;
         ' passing keys(0) ByRef hands them the whole array.
@@ -327,8 +326,7 @@ Public Class FrmTerminal
         GetKeyboardState(keys(0))
 
         If enable = False Then
-            state = CBool(keys(VK_CAPITAL))
-            If state = True Then
+            If CBool(keys(VK_CAPITAL)) Then
                 If os.dwPlatformId = VER_PLATFORM_WIN32_WINDOWS Then
                     ' On the Windows 9x platform the toggle is written straight into the keyboard
                     ' state array.
@@ -337,19 +335,18 @@ Public Class FrmTerminal
                 ElseIf os.dwPlatformId = VER_PLATFORM_WIN32_NT Then
                     ' On NT the toggle is simulated with a key press followed by a release;
                     ' without the release the key would stay held down.
-                    keybd_event(VK_CAPITAL, &H45S, KEYEVENTF_EXTENDEDKEY Or 0, 0)
+                    keybd_event(VK_CAPITAL, &H45S, KEYEVENTF_EXTENDEDKEY, 0)
                     keybd_event(VK_CAPITAL, &H45S, KEYEVENTF_EXTENDEDKEY Or KEYEVENTF_KEYUP, 0)
                 End If
             End If
         ElseIf enable = True Then
-            state = CBool(keys(VK_CAPITAL))
-            If state = False Then
+            If Not CBool(keys(VK_CAPITAL)) Then
                 If os.dwPlatformId = VER_PLATFORM_WIN32_WINDOWS Then
                     keys(VK_CAPITAL) = 1
                     SetKeyboardState(keys(0))
                 ElseIf os.dwPlatformId = VER_PLATFORM_WIN32_NT Then
                     ' Same press and release as above, here to switch Caps Lock on.
-                    keybd_event(VK_CAPITAL, &H45S, KEYEVENTF_EXTENDEDKEY Or 0, 0)
+                    keybd_event(VK_CAPITAL, &H45S, KEYEVENTF_EXTENDEDKEY, 0)
                     keybd_event(VK_CAPITAL, &H45S, KEYEVENTF_EXTENDEDKEY Or KEYEVENTF_KEYUP, 0)
                 End If
             End If

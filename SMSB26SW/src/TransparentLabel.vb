@@ -13,8 +13,8 @@ Public Class TransparentLabel
         ' set first.
         Me.Width = 32 : Me.Height = 32
         Transparent(Image, i)
-        Me.ImageList() = Image
-        Me.ImageIndex() = i
+        Me.ImageList = Image
+        Me.ImageIndex = i
     End Sub
     Private Sub Transparent(ByVal Image As ImageList, ByVal i As Integer)
         ''  Create Bitmap
@@ -35,14 +35,10 @@ Public Class TransparentLabel
 
         ' Create transparent Graphics Path.
         Dim x, y As Int16
-        Dim pix As Color
-        Dim Repere As Integer
         For x = 0 To Me.Width - 1
             For y = 0 To Me.Height - 1
-                pix = bitMap.GetPixel(x, y)
-                Repere = pix.ToArgb()
-                If Repere.ToString() = _
-                        Color.DeepPink.ToArgb().ToString() Then
+                If bitMap.GetPixel(x, y).ToArgb() = _
+                        Color.DeepPink.ToArgb() Then
                     ' Each key-colored pixel adds a 1x1 square, so a 32x32 scan adds at most 1024.
                     transPath.AddRectangle( _
                         New Rectangle(x, y, 1, 1))
