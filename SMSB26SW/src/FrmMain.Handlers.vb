@@ -17,8 +17,6 @@ Partial Public Class FrmMain
     _CentroServizi = New Thread(AddressOf CentroServizi)
     _CentroServizi.Name = "CentroServizi"
     _CentroServizi.Start()
-    Exit Sub
-
   End Sub
 
   Private Sub mnuEsci_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEsci.Click
@@ -35,9 +33,6 @@ Partial Public Class FrmMain
 
     Dim frm As FrmAbout = New FrmAbout
     frm.ShowDialog()
-
-
-    Exit Sub
   End Sub
 
 #End Region
@@ -49,7 +44,6 @@ Partial Public Class FrmMain
     _English = New Thread(AddressOf English)
     _English.Name = "English"
     _English.Start()
-    Exit Sub
   End Sub
 
   Private Sub mnuItaliano_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItaliano.Click
@@ -57,7 +51,6 @@ Partial Public Class FrmMain
     _Italiano = New Thread(AddressOf Italiano)
     _Italiano.Name = "Italiano"
     _Italiano.Start()
-    Exit Sub
   End Sub
 
   Private Sub mnuDeutsch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeutsch.Click
@@ -65,7 +58,6 @@ Partial Public Class FrmMain
     _Deutsch = New Thread(AddressOf Deutsch)
     _Deutsch.Name = "Deutsch"
     _Deutsch.Start()
-    Exit Sub
   End Sub
 
   Private Sub mnuFrançais_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFrançais.Click
@@ -73,7 +65,6 @@ Partial Public Class FrmMain
     _Français = New Thread(AddressOf Français)
     _Français.Name = "Français"
     _Français.Start()
-    Exit Sub
   End Sub
 
 #End Region
@@ -97,7 +88,6 @@ Partial Public Class FrmMain
     Catch Ex As Exception
       MsgBox(Ex.Message, MsgBoxStyle.Exclamation)
     End Try
-    Exit Sub
   End Sub
 
   Private Sub mnuSalva_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSalva.Click
@@ -107,7 +97,6 @@ Partial Public Class FrmMain
     End If
 
     SaveFileDialog1.ShowDialog()
-    Exit Sub
   End Sub
 
   Private Sub mnuAnteprima_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAnteprima.Click
@@ -125,8 +114,6 @@ Partial Public Class FrmMain
     Catch Myex
       MessageBox.Show("An error occurred while trying to load the document for Print Preview. Make sure you currently have access to a printer. A printer must be connected and accessible for Print Preview to work.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
-    Exit Sub
-
   End Sub
 
   Private Sub mnuStampa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStampa.Click
@@ -141,7 +128,6 @@ Partial Public Class FrmMain
     If PrintDialog1.ShowDialog = DialogResult.OK Then
       PrintDocument1.Print()
     End If
-    Exit Sub
   End Sub
 
 #End Region
@@ -213,7 +199,6 @@ Partial Public Class FrmMain
     Catch ex As Exception
       MsgBox(ex.Message, MsgBoxStyle.Exclamation)
     End Try
-    Exit Sub
   End Sub
 
 #End Region
