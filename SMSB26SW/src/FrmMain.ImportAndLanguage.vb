@@ -23,8 +23,8 @@ Partial Public Class FrmMain
             MsgBox(lng.GetString("M011"), MsgBoxStyle.Information, lng.GetString("M008"))
 
             Finestre(True)
-            Me.mnuElettro.[Enabled] = True
-            Me.mnuNum.[Enabled] = True
+            Me.mnuElettro.Enabled = True
+            Me.mnuNum.Enabled = True
             Exit Sub
         End If
 
@@ -627,42 +627,41 @@ Error_Handler:
     End Sub
 
     ''' <summary>
-    ''' True enables and False disables mnuElettro, mnuNum and GB03 together. It is declared as a
-    ''' Function but returns no value, and it is called only for its effect.
+    ''' True enables and False disables mnuElettro, mnuNum and GB03 together.
     ''' </summary>
-    Private Function Finestre(ByVal AttivaDisattiva As Boolean)
+    Private Sub Finestre(ByVal AttivaDisattiva As Boolean)
         Select Case AttivaDisattiva
             Case False
                 Me.mnuElettro.Enabled = False
                 Me.mnuNum.Enabled = False
-                Me.GB03.[Enabled] = False
+                Me.GB03.Enabled = False
             Case True
                 Me.mnuElettro.Enabled = True
                 Me.mnuNum.Enabled = True
-                Me.GB03.[Enabled] = True
+                Me.GB03.Enabled = True
         End Select
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Disables Timer1, shows a full bar for 500 ms, then empties it. The calling thread is blocked
     ''' for that half second.
     ''' </summary>
-    Private Function SpegniTimer()
+    Private Sub SpegniTimer()
         Me.Timer1.Enabled = False
         Me.ProgressBar1.Value = Me.ProgressBar1.Maximum
         Thread.Sleep(500)
         Me.ProgressBar1.Value = 0
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Switches to the second tab (index 1) and makes sender visible before showing the warning
     ''' balloon, so the balloon points at a box that is on screen. The title is M008 and the text is
     ''' M060.
     ''' </summary>
-    Private Function NotificaIngressi(ByVal sender As TextBox)
+    Private Sub NotificaIngressi(ByVal sender As TextBox)
         Me.TBC1.SelectedIndex = 1
         sender.Visible = True
         sender.Show()
         ETip.ShowEditTip(sender, lng.GetString("M008"), lng.GetString("M060"), ETip.BallonTipIcons.Exclamation, MsgBoxStyle.Exclamation)
-    End Function
+    End Sub
 End Class

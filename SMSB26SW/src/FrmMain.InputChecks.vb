@@ -817,7 +817,7 @@ Partial Public Class FrmMain
     ''' MaxTex is only ever raised here, never lowered, and a text of exactly MaxTex characters
     ''' changes nothing.
     ''' </summary>
-    Private Function CaricaFile(ByVal Testo As TextBox)
+    Private Sub CaricaFile(ByVal Testo As TextBox)
         'imposto il massimo di caratteri assegnabili
         With SMSlib1
             ' While the port is open MaxTex stays as it is, and only AggiornaNumber is called for
@@ -836,7 +836,7 @@ Partial Public Class FrmMain
                 End If
             End If
         End With
-    End Function
+    End Sub
 #End Region
 #Region "Connessione Modem"
     Private Sub mnuConnetti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuConnetti.Click

@@ -8,9 +8,6 @@ Partial Public Class FrmMain
 
     '-----------------FUNZIONE DI TEST STAMPA, CARICATA DALLA RELATIVA PROCEDURA------------------------------------------------------------------------
     Private Sub TestodiStampa(ByVal TxPRINT As RichTextBoxEx)
-        ' Data is only used as the second Case label below. Because it is True, that branch runs
-        ' when CB01 is checked, and Case False covers the unchecked state.
-        Dim Data As Boolean = True
         '****************************************************
         'INTESTAZIONE DEL REPORT RIEPILOGATIVO DEL PROGETTO
         '****************************************************
@@ -68,8 +65,7 @@ Partial Public Class FrmMain
                 TxPRINT.AppendText(vbNewLine)
 
 
-            ' This branch runs only when CB01 is checked, because Data is always True.
-            Case Data
+            Case True
                 'CASO 2 : IMPOSTAZIONE DATA OBBLIGATORIA !!
                 TxPRINT.SelectionFont = New Drawing.Font("Courier New", 10, FontStyle.Regular)
                 TxPRINT.AppendText((LB01.Text & ":").PadRight(25)) 'SCRIVI TESTO BOX2(GROUP BOX) Es. modalità impostazione:
