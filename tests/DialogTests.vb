@@ -2,7 +2,7 @@ Imports System.Drawing.Printing
 Imports DorbeTia
 Imports SMSB26SW
 
-''' <summary>DorbeTia's dialogs, menus and status bar as their callers use them (jobs 7, 19, 24, 25).</summary>
+''' <summary>DorbeTia's dialogs, menus and status bar as their callers use them.</summary>
 <Collection("Program")>
 Public Class DialogTests
     Implements IDisposable

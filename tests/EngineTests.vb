@@ -1,7 +1,7 @@
 Imports System.Globalization
 Imports DorbeTia
 
-''' <summary>DorbeTia's Engine against the modem stand-in (jobs 18 and 20-23).</summary>
+''' <summary>DorbeTia's Engine against the modem stand-in.</summary>
 <Collection("Program")>
 Public Class EngineTests
     Implements IDisposable

@@ -1,7 +1,7 @@
 Imports System.Drawing.Printing
 Imports SMSB26SW
 
-''' <summary>FrmMain's own jobs without the modem: files, report, languages, checks, About (jobs 2-4, 6, 14, 16, 17).</summary>
+''' <summary>FrmMain's own jobs without the modem: files, report, languages, checks, About.</summary>
 <Collection("Program")>
 Public Class MainTests
 

@@ -1,7 +1,7 @@
 Imports DorbeTia
 Imports SMSB26SW
 
-''' <summary>FrmMain's modem jobs against the stand-in, as a user runs them (jobs 8-13, 15, 17).</summary>
+''' <summary>FrmMain's modem jobs against the stand-in, as a user runs them.</summary>
 <Collection("Program")>
 Public Class ModemJobTests
     Implements IDisposable

@@ -1,4 +1,4 @@
-''' <summary>Start, Exit and closing the window, each in a program of its own (jobs 1 and 5).</summary>
+''' <summary>Start, Exit and closing the window, each in a program of its own.</summary>
 Public Class StartTests
 
     Private ReadOnly LanguageFile As String = Path.Combine(Folder, "Language.dat")
